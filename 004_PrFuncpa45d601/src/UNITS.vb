@@ -1,0 +1,17 @@
+''' <summary>
+''' Explicit values are the unit codes themselves; declaration order doesn't matter.
+''' </summary>
+Module UNITS
+        Friend Enum Length
+            mm = 1013
+            inch = 1019
+        End Enum
+
+        Friend Enum VolumeFlow
+            m3_hour = 1349
+            m3_sec = 1347
+            liter_sec = 1351
+        End Enum
+
+        Friend Const Percent As Integer = 1342
+End Module
