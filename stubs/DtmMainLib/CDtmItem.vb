@@ -1,0 +1,55 @@
+' Stand-in for the vendor DTM toolkit's data set item: one parameter of the DTM's data model, handed to
+' the private functions as an IFunctionArgument.
+Imports System.Globalization
+Imports MIDETRA.DTM.PrivateFunctions
+
+Namespace DtmMainLib.DtmMain
+  Public Class CDtmItem
+    Implements IFunctionArgument
+
+    Public Sub New(ByVal aId As String, ByVal aName As String, ByVal aDefault As String, ByVal aUnit As String, ByVal aCommItem As String)
+      ID = aId
+      Name = aName
+      DefaultValue = aDefault
+      Value = aDefault
+      Unit = aUnit
+      CommunicationItem = aCommItem
+    End Sub
+
+    Public ReadOnly Property ID() As String Implements IFunctionArgument.ID
+    Public ReadOnly Property Name() As String Implements IFunctionArgument.Name
+    Public Property Value() As String Implements IFunctionArgument.Value
+    Public ReadOnly Property DefaultValue() As String Implements IFunctionArgument.DefaultValue
+    Public ReadOnly Property Unit() As String Implements IFunctionArgument.Unit
+    Public ReadOnly Property CommunicationItem() As String Implements IFunctionArgument.CommunicationItem
+    Public Property DataSource() As TDataSource = TDataSource.e_Template
+    Public Property TreeItemFlags() As TTreeItemFlags Implements IFunctionArgument.TreeItemFlags
+
+    Private ReadOnly Property IFunctionArgument_DataSource() As TDataSource Implements IFunctionArgument.DataSource
+      Get
+        Return DataSource
+      End Get
+    End Property
+
+    ''' <summary>The value as a number; hex values are written "0x..".</summary>
+    Public Property DoubleValue() As Double Implements IFunctionArgument.DoubleValue
+      Get
+        If String.IsNullOrEmpty(Value) Then Return 0
+        If Value.StartsWith("0x", StringComparison.OrdinalIgnoreCase) Then Return Convert.ToInt64(Value.Substring(2), 16)
+        Return Double.Parse(Value, CultureInfo.InvariantCulture)
+      End Get
+      Set(ByVal aValue As Double)
+        Value = aValue.ToString("R", CultureInfo.InvariantCulture)
+      End Set
+    End Property
+
+    Public Property IntValue() As Integer Implements IFunctionArgument.IntValue
+      Get
+        Return CInt(Math.Round(DoubleValue))
+      End Get
+      Set(ByVal aValue As Integer)
+        Value = aValue.ToString(CultureInfo.InvariantCulture)
+      End Set
+    End Property
+  End Class
+End Namespace
