@@ -204,7 +204,7 @@ Public Class CIdentAndMaintenance
             ' icons.
             UpdateGUI()
         Catch ex As Exception
-            Call CHelper.ReportException(System.Reflection.MethodBase.GetCurrentMethod(), ex, AppEnvironment)
+            Call CUtils.ShowException(System.Reflection.MethodBase.GetCurrentMethod(), ex, AppEnvironment)
         End Try
     End Sub
 

@@ -63,7 +63,7 @@ Public Class CShowBMCP
 
 
         Catch ex As Exception
-            CHelper.ReportException(System.Reflection.MethodBase.GetCurrentMethod, ex, Me.AppEnvironment)
+            CUtils.ShowException(System.Reflection.MethodBase.GetCurrentMethod, ex, Me.AppEnvironment)
         End Try
 
     End Sub

@@ -141,7 +141,7 @@ Imports DtmLib
             End With
 
         Catch ex As Exception
-            CHelper.ReportException(Reflection.MethodInfo.GetCurrentMethod(), ex, AppEnvironment)
+            CUtils.ShowException(Reflection.MethodInfo.GetCurrentMethod(), ex, AppEnvironment)
         End Try
     End Sub
     Private Sub PrivateInit(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
@@ -306,7 +306,7 @@ Imports DtmLib
             txtFailSafeVal.Text = FunctionArguments(SimData.FailSafeValue).Value
 
         Catch ex As Exception
-            CHelper.ReportException(Reflection.MethodInfo.GetCurrentMethod(), ex, AppEnvironment)
+            CUtils.ShowException(Reflection.MethodInfo.GetCurrentMethod(), ex, AppEnvironment)
         End Try
     End Sub
 

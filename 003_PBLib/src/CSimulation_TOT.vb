@@ -86,7 +86,7 @@ Partial Public Class CSimulation_TOT
 
             End With
         Catch ex As Exception
-            CHelper.ReportException(Reflection.MethodBase.GetCurrentMethod(), ex, AppEnvironment)
+            CUtils.ShowException(Reflection.MethodBase.GetCurrentMethod(), ex, AppEnvironment)
         End Try
     End Sub
 
@@ -505,7 +505,7 @@ Partial Public Class CSimulation_TOT
             ' The value must fit an unsigned 32-bit range, 0 to C_32BitValueTotalCount - 1.
             If ll < 0 Or ll > C_32BitValueTotalCount - 1 Then
                 bb = CUtils.FrameMessage(AppEnvironment, Translator.GetEntry("msg_ValueOutOfRange") & vbNewLine & _
-                                          Translator.GetEntry("msg_WouldYouLikeRepeat"), "CPT_Simulation", _
+                                          Translator.GetEntry("msg_WouldYouLikeRepeat"), "$CPT_Simulation", _
                                            MessageBoxButtons.YesNo, MessageBoxIcon.Stop, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes
                 If bb Then
                     ' The flag tells tbx_Enter not to overwrite m_SavedText when focus returns for

@@ -362,12 +362,12 @@ Partial Public Class CSimulation_PB
             ' counters).
             GetFunctionArguments = New IFunctionArgument(23) {}
             ' First element to read
-            GetFunctionArguments(0) = Me.FunctionArguments(4)
-            GetFunctionArguments(1) = Me.FunctionArguments(C_DiagExtSim)
+            GetFunctionArguments.SetValue(Me.FunctionArguments(4), 0)
+            GetFunctionArguments.SetValue(Me.FunctionArguments(C_DiagExtSim), 1)
             ' C_Ls3_NoOfNewValues is 21 here, so Idx runs 0 to 21 and covers the 22 arguments 7 to
             ' 28.
             For Idx As Integer = 0 To C_Ls3_NoOfNewValues
-                GetFunctionArguments(Idx + 2) = Me.FunctionArguments(Idx + 7)
+                GetFunctionArguments.SetValue(Me.FunctionArguments(Idx + 7), Idx + 2)
             Next
         Else
             If a_SimMode = 1 Then
@@ -375,11 +375,11 @@ Partial Public Class CSimulation_PB
                 ' only argument 6.
                 GetFunctionArguments = New IFunctionArgument(21) {}
                 For Idx As Integer = 0 To C_Ls3_NoOfNewValues
-                    GetFunctionArguments(Idx) = Me.FunctionArguments(Idx + 7)
+                    GetFunctionArguments.SetValue(Me.FunctionArguments(Idx + 7), Idx)
                 Next
             Else
                 GetFunctionArguments = New IFunctionArgument(0) {}
-                GetFunctionArguments(0) = Me.FunctionArguments(6)
+                GetFunctionArguments.SetValue(Me.FunctionArguments(6), 0)
             End If
         End If
     End Function
