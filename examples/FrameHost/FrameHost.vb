@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Imports DtmMainLib.DtmMain
 Imports DtmMainLib.GUI
 
-Module FrameHost
+Public Module FrameHost
   Private m_Dtm As CDtmMainPrototypeProfibus
   Private ReadOnly m_Windows As New Dictionary(Of String, Form)
 

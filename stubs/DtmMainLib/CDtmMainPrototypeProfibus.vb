@@ -108,7 +108,7 @@ Namespace DtmMainLib.DtmMain
 
     ''' <summary>Goes online: connects the device stand-in, loaded from Device.xml beside the toolkit.</summary>
     Public Sub Connect()
-      m_Device = New Global.Device.CPADevice(Path.Combine(Path.GetDirectoryName(GetType(Global.Device.CPADevice).Assembly.Location), "Device.xml"))
+      m_Device = New Global.Device.CPADevice(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Global.Device.CPADevice).Assembly.CodeBase).LocalPath), "Device.xml"))
       m_Device.openConnection(TValidateType.vtNone)
       NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.UpdateGUI)
     End Sub

@@ -8,14 +8,14 @@ Namespace MIDETRA.DTM.FDT.Runtime
     End Enum
 
     ''' <summary>The registry file; by default beside the toolkit's assembly.</summary>
-    Public Shared RegistryFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CRTRegisterServices).Assembly.Location), "RTRegistry.txt")
+    Public Shared RegistryFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(CRTRegisterServices).Assembly.CodeBase).LocalPath), "RTRegistry.txt")
 
     Public Shared Function Registered() As Dictionary(Of String, String)
       Dim entries As New Dictionary(Of String, String)
       If IO.File.Exists(RegistryFile) Then
         For Each line As String In IO.File.ReadAllLines(RegistryFile)
-          Dim parts() As String = line.Split("="c)
-          If parts.Length = 2 Then entries(parts(0)) = parts(1)
+          Dim separator As Integer = line.LastIndexOf("="c)
+          If separator > 0 Then entries(line.Substring(0, separator)) = line.Substring(separator + 1)
         Next
       End If
       Return entries
