@@ -216,7 +216,7 @@ Namespace DtmMainLib.DtmMain
     ''' <summary>Saves the item values to DataSetPath (when the frame gave one) and marks the data set stored.</summary>
     Public Sub DoSaveRequest() Implements IGUIDataServer.DoSaveRequest
       If DataSetPath IsNot Nothing Then
-        Dim table As New DataTable("Value")
+        Dim table As New DataTable("ItemValue")
         table.Columns.Add("ID")
         table.Columns.Add("Value")
         For Each item As CDtmItem In Items.Values
@@ -231,7 +231,7 @@ Namespace DtmMainLib.DtmMain
     Public Sub LoadDataSet()
       Dim ds As New DataSet
       ds.ReadXml(DataSetPath)
-      For Each row As DataRow In ds.Tables("Value").Rows
+      For Each row As DataRow In ds.Tables("ItemValue").Rows
         If Items.ContainsKey(CStr(row("ID"))) Then Items(CStr(row("ID"))).Value = Field(row, "Value")
       Next
     End Sub

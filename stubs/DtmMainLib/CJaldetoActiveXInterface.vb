@@ -109,6 +109,20 @@ Namespace DtmMainLib.GUI
       m_Gui.GUIEvent(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.DoneWriteParameter, New Object() {InvokeId, code = 0})
     End Sub
 
+    Private m_Valid As Boolean = True
+
+    ''' <summary>Validates the entries of the function's control, as WinForms validation does.</summary>
+    Public Overrides Function ValidateGUIControl() As Boolean
+      m_Valid = ValidateChildren()
+      Return m_Valid
+    End Function
+
+    Public Overrides ReadOnly Property GetGUIDataSetState() As ParameterState
+      Get
+        Return If(m_Valid, ParameterState.Valid, CType(0, ParameterState))
+      End Get
+    End Property
+
     Public Overrides Sub UpdateGUIControl(ByVal aUpdateAll As Boolean)
       If m_Extern IsNot Nothing Then m_Extern.UpdateDataToExternalControl(m_Args, m_Dtm)
     End Sub
