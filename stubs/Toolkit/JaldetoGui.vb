@@ -97,18 +97,19 @@ Namespace JALDETO.GUI
     End Sub
   End Class
 
+  ''' <summary>A failed transaction: the item and the DPV1 error (decode &amp;H80, then the device's error code).</summary>
   Public Class CCommunicationItemEventArgs
     Implements ICommunicationItemEventArgs
     Public Sub New(ByVal aItem As String, ByVal aResponseCode As Byte)
       Item = aItem
-      ResponseCode = New Byte() {aResponseCode}
+      ResponseCode = New Byte() {&H80, aResponseCode}
     End Sub
     Public ReadOnly Property Item() As String Implements ICommunicationItemEventArgs.Item
     Public ReadOnly Property ResponseCode() As Byte() Implements ICommunicationItemEventArgs.ResponseCode
   End Class
 
   ''' <summary>Base of a panel that reads and writes its arguments through the device connection. Each
-  ''' read or write is answered later, on the panel's thread, by one CommTransactionsFinished or
+  ''' read or write is answered about 20 ms later, on the panel's thread, by one CommTransactionsFinished or
   ''' CommTransactionsFinishedWithError.</summary>
   Public Class CJaldetoAuxPrivateGUIComm
     Inherits CJaldetoAuxPrivateGUI
@@ -120,6 +121,7 @@ Namespace JALDETO.GUI
       MyBase.New(a_args, a_env)
     End Sub
 
+    Private Const TRANSACTION_TIME_MS As Integer = 20
     Public Event CommTransactionsFinished()
     Public Event CommTransactionsFinishedWithError(ByVal a_args As ICommunicationItemEventArgs)
 
@@ -166,14 +168,17 @@ Namespace JALDETO.GUI
           Exit For
         End If
       Next
-      If Not IsHandleCreated Then CreateHandle()
-      BeginInvoke(New MethodInvoker(Sub()
-                                      If failed Is Nothing Then
-                                        RaiseEvent CommTransactionsFinished()
-                                      Else
-                                        RaiseEvent CommTransactionsFinishedWithError(failed)
-                                      End If
-                                    End Sub))
+      ' The answer comes later, on the panel's thread, as a bus transaction would.
+      Dim answer As New Timer With {.Interval = TRANSACTION_TIME_MS}
+      AddHandler answer.Tick, Sub()
+                                answer.Dispose()
+                                If failed Is Nothing Then
+                                  RaiseEvent CommTransactionsFinished()
+                                Else
+                                  RaiseEvent CommTransactionsFinishedWithError(failed)
+                                End If
+                              End Sub
+      answer.Start()
       Return True
     End Function
   End Class
