@@ -31,7 +31,7 @@ Public Module FrameHost
       Console.WriteLine(row("ID") & vbTab & row("Name"))
     Next
 
-    If args.Length > 1 Then Return RunDataFunction(args)
+    If args.Length > 0 AndAlso m_Dtm.IsDataFunction(args(0)) Then Return RunDataFunction(args)
 
     Dim frame As New Form With {.Text = "FrameHost", .Width = 300, .Height = 520}
     Dim list As New ListBox With {.Dock = DockStyle.Fill}

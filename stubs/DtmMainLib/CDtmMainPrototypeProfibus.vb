@@ -70,6 +70,14 @@ Namespace DtmMainLib.DtmMain
       Return Nothing
     End Function
 
+    ''' <summary>True for a function that computes (a method not returning a panel), False for one that opens a panel.</summary>
+    Public Function IsDataFunction(ByVal aFunctionId As String) As Boolean
+      Dim row As DataRow = FindFunction(aFunctionId)
+      If Field(row, "Method") = "" Then Return False
+      Dim t As Type = New CPrivateFunction().AssemblyResolve(InstallPath, Field(row, "Assembly")).GetType(Field(row, "Type"), True)
+      Return Not GetType(IExternGUIControl).IsAssignableFrom(t.GetMethod(Field(row, "Method")).ReturnType)
+    End Function
+
     ''' <summary>The function's arguments, built from the data set's items.</summary>
     Public Function GetArguments(ByVal aFunctionId As String) As IFunctionArgument()
       Dim args As New List(Of IFunctionArgument)
@@ -80,13 +88,16 @@ Namespace DtmMainLib.DtmMain
     End Function
 
     ''' <summary>Runs a function of the data model: calls its method, or creates its control class, with the
-    ''' arguments from the data set and this DTM as environment. What the function writes stays in the data set.</summary>
+    ''' arguments from the data set and this DTM as environment, under the function's action (its Action
+    ''' column, e.g. DEV_UPLOAD for a post-read function) unless one is given. What the function writes
+    ''' stays in the data set.</summary>
     Public Function InvokeFunction(ByVal aFunctionId As String, Optional ByVal aAction As TCurrentAction = TCurrentAction.NO_ACTION) As Object
       Dim row As DataRow = FindFunction(aFunctionId)
       If row Is Nothing Then Throw New ArgumentException("Unknown function " & aFunctionId)
       Dim asm As Reflection.Assembly = New CPrivateFunction().AssemblyResolve(InstallPath, Field(row, "Assembly"))
       Dim t As Type = asm.GetType(Field(row, "Type"), True)
       Dim args() As Object = {GetArguments(aFunctionId), CType(Me, IAppEnvironment)}
+      If aAction = TCurrentAction.NO_ACTION AndAlso Field(row, "Action") <> "" Then aAction = CType([Enum].Parse(GetType(TCurrentAction), Field(row, "Action")), TCurrentAction)
       m_CurrentAction = aAction
       Try
         If Field(row, "Method") = "" Then Return Activator.CreateInstance(t, args)

@@ -7,32 +7,36 @@ Imports MIDETRA.DTM.PrivateFunctions
 
 Namespace JALDETO.Conversion
   Public Class CUnitConversion
-    ''' <summary>PROFIBUS PA unit codes: dimension and factor to the dimension's base unit.</summary>
-    Private Shared ReadOnly Units As New Dictionary(Of Integer, KeyValuePair(Of String, Double)) From {
-      {1013, New KeyValuePair(Of String, Double)("length", 0.001)},
-      {1019, New KeyValuePair(Of String, Double)("length", 0.0254)},
-      {1342, New KeyValuePair(Of String, Double)("percent", 1)},
-      {1347, New KeyValuePair(Of String, Double)("volume flow", 1)},
-      {1348, New KeyValuePair(Of String, Double)("volume flow", 1 / 60)},
-      {1349, New KeyValuePair(Of String, Double)("volume flow", 1 / 3600)},
-      {1350, New KeyValuePair(Of String, Double)("volume flow", 1 / 86400)},
-      {1351, New KeyValuePair(Of String, Double)("volume flow", 0.001)},
-      {1352, New KeyValuePair(Of String, Double)("volume flow", 0.001 / 60)},
-      {1353, New KeyValuePair(Of String, Double)("volume flow", 0.001 / 3600)}}
+    ''' <summary>PROFIBUS PA unit codes: dimension, and factor and offset to the dimension's base unit
+    ''' (base = value * factor + offset).</summary>
+    Private Shared ReadOnly Units As New Dictionary(Of Integer, Tuple(Of String, Double, Double)) From {
+      {1000, Tuple.Create("temperature", 1.0, 0.0)},
+      {1001, Tuple.Create("temperature", 1.0, 273.15)},
+      {1002, Tuple.Create("temperature", 5 / 9, 459.67 * 5 / 9)},
+      {1003, Tuple.Create("temperature", 5 / 9, 0.0)},
+      {1013, Tuple.Create("length", 0.001, 0.0)},
+      {1019, Tuple.Create("length", 0.0254, 0.0)},
+      {1342, Tuple.Create("percent", 1.0, 0.0)},
+      {1347, Tuple.Create("volume flow", 1.0, 0.0)},
+      {1348, Tuple.Create("volume flow", 1 / 60, 0.0)},
+      {1349, Tuple.Create("volume flow", 1 / 3600, 0.0)},
+      {1350, Tuple.Create("volume flow", 1 / 86400, 0.0)},
+      {1351, Tuple.Create("volume flow", 0.001, 0.0)},
+      {1352, Tuple.Create("volume flow", 0.001 / 60, 0.0)},
+      {1353, Tuple.Create("volume flow", 0.001 / 3600, 0.0)}}
 
     ''' <summary>Converts the values in a_args(3) and up, in place, from the unit in a_args(2) to the unit
     ''' in a_args(1); a_args(2) then holds that unit. a_args(0) is the standard unit of the quantity.
     ''' False, and nothing changed, for unknown units or units of different dimensions.</summary>
     Public Shared Function DoUnitConversion(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As Boolean
-      Dim target As Integer = a_args(1).IntValue
-      Dim source As Integer = a_args(2).IntValue
-      If Not Units.ContainsKey(target) OrElse Not Units.ContainsKey(source) Then Return False
-      If Units(target).Key <> Units(source).Key Then Return False
-      Dim factor As Double = Units(source).Value / Units(target).Value
+      Dim target As Tuple(Of String, Double, Double) = Nothing
+      Dim source As Tuple(Of String, Double, Double) = Nothing
+      If Not Units.TryGetValue(a_args(1).IntValue, target) OrElse Not Units.TryGetValue(a_args(2).IntValue, source) Then Return False
+      If target.Item1 <> source.Item1 Then Return False
       For i As Integer = 3 To a_args.Length - 1
-        a_args(i).DoubleValue = a_args(i).DoubleValue * factor
+        a_args(i).DoubleValue = (a_args(i).DoubleValue * source.Item2 + source.Item3 - target.Item3) / target.Item2
       Next
-      a_args(2).IntValue = target
+      a_args(2).IntValue = a_args(1).IntValue
       Return True
     End Function
   End Class
