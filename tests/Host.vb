@@ -1,6 +1,8 @@
 Imports DtmMainLib.DtmMain
 Imports DtmMainLib.GUI
 
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Does the frame's part for a test, as FrameHost does: the DTM by ProgId, its GUI control in a
 ''' window, and the frame's dialog answered from a list.</summary>
 Public Class Host
