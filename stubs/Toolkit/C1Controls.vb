@@ -2,6 +2,7 @@
 ' WinForms controls with the members the panels use. Rows and columns count from 0 and include the
 ' fixed (header) rows, as in the real grid.
 Imports System.ComponentModel
+Imports System.Text.RegularExpressions
 
 Namespace C1.Win.C1FlexGrid.Util.BaseControls
   Public Enum BorderStyleEnum
@@ -124,8 +125,7 @@ Namespace C1.Win.C1FlexGrid
     End Property
   End Class
 
-  ''' <summary>The grid. ColumnInfo lists the columns as "Caption:Width:Type:Editable" separated by ";"
-  ''' (Type String or Boolean; a Boolean column shows check boxes); row 0 is the fixed caption row.</summary>
+  ''' <summary>The grid; row 0 is the fixed caption row unless Rows.Fixed says otherwise.</summary>
   Public Class C1FlexGrid
     Inherits UserControl
     Implements ISupportInitialize
@@ -198,6 +198,8 @@ Namespace C1.Win.C1FlexGrid
       End Set
     End Property
 
+    ''' <summary>The columns as the real grid writes them: "count,…,Columns:0{Width:…;Caption:"…";AllowEditing:False;
+    ''' Style:"DataType:System.Boolean;…";}" with a tab after each column. A Boolean column shows check boxes.</summary>
     Public Property ColumnInfo() As String
       Get
         Return m_ColumnInfo
@@ -206,12 +208,19 @@ Namespace C1.Win.C1FlexGrid
         m_ColumnInfo = aValue
         View.Columns.Clear()
         m_Editable.Clear()
-        For Each column As String In aValue.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
-          Dim parts() As String = column.Split(":"c)
-          Dim gridColumn As New DataGridViewTextBoxColumn With {.Width = CInt(parts(1)), .SortMode = DataGridViewColumnSortMode.NotSortable, .Tag = parts(0)}
-          gridColumn.ValueType = If(parts(2) = "Boolean", GetType(Boolean), GetType(Object))
+        Dim count As Integer = CInt(aValue.Split(","c)(0))
+        Dim specs As New Dictionary(Of Integer, String)
+        For Each spec As Match In Regex.Matches(aValue, "(\d+)\{([^}]*)\}")
+          specs(CInt(spec.Groups(1).Value)) = spec.Groups(2).Value
+        Next
+        For c As Integer = 0 To count - 1
+          Dim spec As String = If(specs.ContainsKey(c), specs(c), "")
+          Dim width As Match = Regex.Match(spec, "Width:(\d+)")
+          Dim gridColumn As New DataGridViewTextBoxColumn With {.Width = If(width.Success, CInt(width.Groups(1).Value), 100), _
+            .SortMode = DataGridViewColumnSortMode.NotSortable, .Tag = Regex.Match(spec, "Caption:""([^""]*)""").Groups(1).Value}
+          gridColumn.ValueType = If(spec.Contains("DataType:System.Boolean"), GetType(Boolean), GetType(Object))
           View.Columns.Add(gridColumn)
-          m_Editable.Add(CBool(parts(3)))
+          m_Editable.Add(Not spec.Contains("AllowEditing:False"))
         Next
         ApplyFixed()
       End Set
