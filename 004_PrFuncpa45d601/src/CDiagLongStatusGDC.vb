@@ -18,26 +18,26 @@ Public Class CDiagLongStatusGDC
     Private Const C_VersionPrm As Integer = 0
     Private Const C_Ls0_LongStatus As Integer = 1
     Private Const C_Ls0_NoOfNewValues As Integer = 2
-    Private Const C_Ls1_LongStatus As Integer = 2
-    Private Const C_Ls1_NoOfNewValues As Integer = 3
-    Private Const C_Ls2_LongStatus As Integer = 3
-    Private Const C_Ls2_NoOfNewValues As Integer = 4
-    Private Const C_Ls3_LongStatus As Integer = 4
-    Private Const C_Ls3_NoOfNewValues As Integer = 5
-    Private Const C_Ls4_LongStatus As Integer = 5
-    Private Const C_Ls4_NoOfNewValues As Integer = 6
-    Private Const C_Ls5_LongStatus As Integer = 6
-    Private Const C_Ls5_NoOfNewValues As Integer = 7
-    Private Const C_Ls6_LongStatus As Integer = 7
-    Private Const C_Ls6_NoOfNewValues As Integer = 8
-    Private Const C_Ls7_LongStatus As Integer = 8
-    Private Const C_Ls7_NoOfNewValues As Integer = 9
-    Private Const C_Ls8_LongStatus As Integer = 9
-    Private Const C_Ls8_NoOfNewValues As Integer = 10
-    Private Const C_Ls9_LongStatus As Integer = 10
-    Private Const C_Ls9_NoOfNewValues As Integer = 11
-    Private Const C_Ls10_LongStatus As Integer = 11
-    Private Const C_Ls10_NoOfNewValues As Integer = 12
+    Private Const C_Ls1_LongStatus As Integer = 3
+    Private Const C_Ls1_NoOfNewValues As Integer = 4
+    Private Const C_Ls2_LongStatus As Integer = 5
+    Private Const C_Ls2_NoOfNewValues As Integer = 6
+    Private Const C_Ls3_LongStatus As Integer = 7
+    Private Const C_Ls3_NoOfNewValues As Integer = 8
+    Private Const C_Ls4_LongStatus As Integer = 9
+    Private Const C_Ls4_NoOfNewValues As Integer = 10
+    Private Const C_Ls5_LongStatus As Integer = 11
+    Private Const C_Ls5_NoOfNewValues As Integer = 12
+    Private Const C_Ls6_LongStatus As Integer = 13
+    Private Const C_Ls6_NoOfNewValues As Integer = 14
+    Private Const C_Ls7_LongStatus As Integer = 15
+    Private Const C_Ls7_NoOfNewValues As Integer = 16
+    Private Const C_Ls8_LongStatus As Integer = 17
+    Private Const C_Ls8_NoOfNewValues As Integer = 18
+    Private Const C_Ls9_LongStatus As Integer = 19
+    Private Const C_Ls9_NoOfNewValues As Integer = 20
+    Private Const C_Ls10_LongStatus As Integer = 21
+    Private Const C_Ls10_NoOfNewValues As Integer = 22
 
     Private m_IsConnectionOpened As Boolean
     Private m_State As eStates

@@ -304,7 +304,7 @@ Public Class CSimulation_TB
             End If
         Catch lException As Exception
             If (FrameMessage(Me.AppEnvironment, lException.Message & vbCrLf & Translator.GetEntry("msg_WouldYouLikeRepeat"), _
-              "$cpt_IFC300FlowDTM", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes) Then
+              "$cpt_ESK4FlowDTM", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes) Then
                 m_ReenterState = True
                 e.Cancel = True
             Else

@@ -103,7 +103,8 @@ Namespace DtmMainLib.DtmMain
         If Field(row, "Method") = "" Then Return Activator.CreateInstance(t, args)
         Return t.GetMethod(Field(row, "Method")).Invoke(Nothing, args)
       Catch ex As Reflection.TargetInvocationException
-        Throw ex.InnerException
+        Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+        Throw
       Finally
         m_CurrentAction = TCurrentAction.NO_ACTION
       End Try

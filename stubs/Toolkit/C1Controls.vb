@@ -150,10 +150,8 @@ Namespace C1.Win.C1FlexGrid
       AddHandler View.CellBeginEdit, Sub(sender, e) e.Cancel = Not CanEdit(e.RowIndex, e.ColumnIndex)
       AddHandler View.CurrentCellDirtyStateChanged, Sub(sender, e) If View.IsCurrentCellDirty Then View.CommitEdit(DataGridViewDataErrorContexts.Commit)
       AddHandler View.CellValidating, AddressOf OnCellValidating
-      AddHandler View.CellValueChanged, Sub(sender, e) If e.RowIndex >= 0 AndAlso Not m_Setting Then RaiseEvent AfterEdit(Me, New RowColEventArgs(e.RowIndex, e.ColumnIndex))
+      AddHandler View.CellEndEdit, Sub(sender, e) RaiseEvent AfterEdit(Me, New RowColEventArgs(e.RowIndex, e.ColumnIndex))
     End Sub
-
-    Private m_Setting As Boolean
 
     Private Function CanEdit(ByVal aRow As Integer, ByVal aCol As Integer) As Boolean
       Return AllowEditing AndAlso aRow >= FixedRows AndAlso aCol < m_Editable.Count AndAlso m_Editable(aCol)
@@ -249,9 +247,7 @@ Namespace C1.Win.C1FlexGrid
         If aRow >= FixedRows AndAlso View.Columns(aCol).ValueType Is GetType(Boolean) AndAlso aValue IsNot Nothing AndAlso Not TypeOf aValue Is String Then
           aValue = CBool(aValue)
         End If
-        m_Setting = True
         View.Rows(aRow).Cells(aCol).Value = aValue
-        m_Setting = False
       End Set
     End Property
 
