@@ -463,7 +463,7 @@ Public Class CDetailedDiagnosis
         Dim fg As C1.Win.C1FlexGrid.C1FlexGrid = CType(sender, C1.Win.C1FlexGrid.C1FlexGrid)
 
         If e.Col = 2 Then
-            Dim index As Integer = e.Row - 1
+            Dim index As Integer = Array.FindIndex(m_Diag, Function(bit) bit.TableRow = e.Row)
             If (index >= 0 And index < m_Diag.Length) Then
                 If IsDisabledBit(m_Diag(index)) Then
                     ' A disabled bit's filter cannot be changed; cancelling keeps the previous
