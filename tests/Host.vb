@@ -10,6 +10,7 @@ Public Class Host
 
   Public ReadOnly Dtm As CDtmMainPrototypeProfibus
   Public ReadOnly Messages As New List(Of String)
+  Public ReadOnly Captions As New List(Of String)
   Public ReadOnly Answers As New Queue(Of DialogResult)
   Public ReadOnly Closed As New List(Of String)
   Public ReadOnly Opened As New List(Of String)
@@ -20,6 +21,7 @@ Public Class Host
     Dtm.RTContext = New Object()
     Dtm.FrameDialog = Function(text, caption, buttons, icon, defaultButton)
                         Messages.Add(text)
+                        Captions.Add(caption)
                         Return If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
                       End Function
     AddHandler Dtm.CloseRequested, Sub(invokeId) Closed.Add(invokeId)

@@ -62,10 +62,22 @@ Public Module FrameHost
     window.Show()
     If Not control.Init(m_Dtm, aFunctionId) Then Console.WriteLine("Init of " & aFunctionId & " failed")
     m_Windows(control.InvokeId) = window
+    Dim resetTotalizer As PBLib.CCtrlResetTot = TryCast(control.FunctionControl, PBLib.CCtrlResetTot)
+    If resetTotalizer IsNot Nothing Then
+      resetTotalizer.SetLanguage(New JALDETO.GUI.CJaldetoPrivateGUITranslator(m_Dtm, "PBLib"))
+      AddHandler resetTotalizer.ResetEvent, Sub(sender, e) CarryOutReset(m_Dtm, e)
+    End If
     AddHandler window.FormClosing, Sub(sender, e)
                                      m_Windows.Remove(control.InvokeId)
                                      control.CloseGUI()
                                    End Sub
+  End Sub
+
+  ''' <summary>Carries out a totalizer reset on the device: the preset value first when presetting, then the action.</summary>
+  Public Sub CarryOutReset(ByVal aDtm As CDtmMainPrototypeProfibus, ByVal e As PBLib.CCtrlResetTot.ResetEventArg)
+    If aDtm.Device Is Nothing Then Return
+    If e.ResetAction = PBLib.CCtrlResetTot.eResetAction.Preset Then aDtm.Device.Write(e.args(2).CommunicationItem, e.args(2).Value)
+    aDtm.Device.Write(e.args(0).CommunicationItem, e.args(0).Value)
   End Sub
 
   ''' <summary>Runs a data function with the item values given as ID=value and prints what it did.</summary>

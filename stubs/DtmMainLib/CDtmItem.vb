@@ -31,12 +31,13 @@ Namespace DtmMainLib.DtmMain
       End Get
     End Property
 
-    ''' <summary>The value as a number; hex values are written "0x..".</summary>
+    ''' <summary>The value as a number; hex values are written "0x..", and a text that is no number counts 0.</summary>
     Public Property DoubleValue() As Double Implements IFunctionArgument.DoubleValue
       Get
-        If String.IsNullOrEmpty(Value) Then Return 0
-        If Value.StartsWith("0x", StringComparison.OrdinalIgnoreCase) Then Return Convert.ToInt64(Value.Substring(2), 16)
-        Return Double.Parse(Value, CultureInfo.InvariantCulture)
+        Dim number As Double
+        If Value IsNot Nothing AndAlso Value.StartsWith("0x", StringComparison.OrdinalIgnoreCase) Then Return Convert.ToInt64(Value.Substring(2), 16)
+        If Double.TryParse(Value, NumberStyles.Float, CultureInfo.InvariantCulture, number) Then Return number
+        Return 0
       End Get
       Set(ByVal aValue As Double)
         Value = aValue.ToString("R", CultureInfo.InvariantCulture)

@@ -354,9 +354,10 @@ Namespace DtmMainLib.DtmMain
       Return FrameDialog.Invoke(aText, If(aCaption, ""), aButtons, aIcon, aDefaultButton)
     End Function
 
+    ''' <summary>The install folder, with a separator at the end.</summary>
     Public ReadOnly Property AppPath() As String Implements IAppEnvironment.AppPath
       Get
-        Return InstallPath
+        Return InstallPath & Path.DirectorySeparatorChar
       End Get
     End Property
 
