@@ -3,16 +3,6 @@ Imports C1.Win.C1FlexGrid
 
 ''' <summary>Jobs J18-J23: diagnosis, alarm and protection panels of part 004 against the device stand-in.</summary>
 Public Class DiagnosisTests
-  Private Shared Function Find(Of T As Control)(ByVal aControl As Control, ByVal aName As String) As T
-    Return PanelTests.Find(Of T)(aControl, aName)
-  End Function
-
-  Private Shared Function DeviceValue(ByVal aHost As Host, ByVal aItem As String) As String
-    Dim value As String = Nothing
-    aHost.Dtm.Device.Read(aItem, value)
-    Return value
-  End Function
-
   ''' <summary>The rows of a grid as "name=value[=col2]", captions left out.</summary>
   Private Shared Function Rows(ByVal aGrid As C1FlexGrid) As String()
     Return Enumerable.Range(aGrid.Rows.Fixed, aGrid.Rows.Count - aGrid.Rows.Fixed).Select(Function(r) String.Join("=", Enumerable.Range(0, aGrid.Cols.Count).Select(Function(c) Convert.ToString(aGrid(r, c))))).ToArray()
@@ -28,25 +18,18 @@ Public Class DiagnosisTests
     Host.Pump()
   End Sub
 
-  Private Shared Sub ClickWhenEnabled(ByVal aPanel As Control, ByVal aButton As String)
-    Dim button As Button = Find(Of Button)(aPanel, aButton)
-    Host.Pump(Function() button.Enabled)
-    button.PerformClick()
-    Host.Pump(Function() button.Enabled)
-  End Sub
-
   <Fact>
   Public Sub J18_DiagnosisShowsActiveBitsFirst()
     Using host As New Host(True)
       Dim panel As Control = host.Open("Diagnosis").FunctionControl
       Host.Pump()
-      Assert.Equal({"Hardware failure electronics=True", "Maintenance required=True", "Hardware failure mechanics=False"}, Rows(Find(Of C1FlexGrid)(panel, "FG_Std")).Take(3))
-      Assert.Equal("Empty pipe=True", Rows(Find(Of C1FlexGrid)(panel, "FG_Ext"))(0))
+      Assert.Equal({"Hardware failure electronics=True", "Maintenance required=True", "Hardware failure mechanics=False"}, Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Std")).Take(3))
+      Assert.Equal("Empty pipe=True", Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Ext"))(0))
       host.Dtm.Device.Write("DIAG_EXT", "000000000000")
-      Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = True
-      Host.Pump(Function() Rows(Find(Of C1FlexGrid)(panel, "FG_Ext"))(0).EndsWith("False"))
-      Assert.DoesNotContain("Empty pipe=True", Rows(Find(Of C1FlexGrid)(panel, "FG_Ext")))
-      Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = False
+      Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = True
+      Host.Pump(Function() Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Ext"))(0).EndsWith("False"))
+      Assert.DoesNotContain("Empty pipe=True", Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Ext")))
+      Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = False
       Host.Pump()
     End Using
   End Sub
@@ -57,7 +40,7 @@ Public Class DiagnosisTests
       host.Dtm.Device.Write("DIAG_STD", "0900000000800000")
       Dim panel As Control = host.Open("DetailedDiagnosis").FunctionControl
       Host.Pump()
-      Dim grid As C1FlexGrid = Find(Of C1FlexGrid)(panel, "FG_Std")
+      Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_Std")
       ' Active bits come first: bit 47, the one whose filter may be changed, is in row 3.
       Assert.Equal("Extended diagnosis available=True=True", Rows(grid)(2))
       Assert.Equal("Cold start=False=True", Rows(grid)(5))
@@ -65,8 +48,8 @@ Public Class DiagnosisTests
       Assert.Equal("True", Convert.ToString(grid(6, 2)))
       Edit(grid, 3, 2, "False")
       Assert.Equal("False", Convert.ToString(grid(3, 2)))
-      ClickWhenEnabled(panel, "btnWriteMasks")
-      Assert.Equal("FFFFFFFFFF7FFFFF", DeviceValue(host, "DIAG_STD_FILTER"))
+      Host.Click(panel, "btnWriteMasks")
+      Assert.Equal("FFFFFFFFFF7FFFFF", host.DeviceValue("DIAG_STD_FILTER"))
     End Using
   End Sub
 
@@ -74,15 +57,15 @@ Public Class DiagnosisTests
   Public Sub J20_LongStatusWordsAreReadFromTheirArguments()
     Using host As New Host(True)
       Dim panel As Control = host.Open("GDC_LongStatus").FunctionControl
-      Host.Pump(Function() Find(Of TextBox)(panel, "tbx_10").Text = "0x00000000")
-      Assert.Equal({"0x00000006", "0x0006"}, {Find(Of TextBox)(panel, "tbx_6").Text, Find(Of TextBox)(panel, "tbx_6_1").Text})
-      Assert.Equal({"0x00000001", "0x0001"}, {Find(Of TextBox)(panel, "tbx_1").Text, Find(Of TextBox)(panel, "tbx_1_1").Text})
+      Host.Pump(Function() Host.Find(Of TextBox)(panel, "tbx_10").Text = "0x00000000")
+      Assert.Equal({"0x00000006", "0x0006"}, {Host.Find(Of TextBox)(panel, "tbx_6").Text, Host.Find(Of TextBox)(panel, "tbx_6_1").Text})
+      Assert.Equal({"0x00000001", "0x0001"}, {Host.Find(Of TextBox)(panel, "tbx_1").Text, Host.Find(Of TextBox)(panel, "tbx_1_1").Text})
       host.Dtm.Device.Write("PB_LS9", "00000099")
-      Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = True
-      Host.Pump(Function() Find(Of TextBox)(panel, "tbx_9").Text = "0x00000099")
-      Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = False
+      Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = True
+      Host.Pump(Function() Host.Find(Of TextBox)(panel, "tbx_9").Text = "0x00000099")
+      Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = False
       Host.Pump()
-      Assert.Equal("0x00000099", Find(Of TextBox)(panel, "tbx_9").Text)
+      Assert.Equal("0x00000099", Host.Find(Of TextBox)(panel, "tbx_9").Text)
     End Using
   End Sub
 
@@ -90,11 +73,11 @@ Public Class DiagnosisTests
   Public Sub J21_HistoryIsReadAndReset()
     Using host As New Host(True)
       Dim panel As Control = host.Open("DiagnosisHistory").FunctionControl
-      ClickWhenEnabled(panel, "btnUpdate")
-      Dim grid As C1FlexGrid = Find(Of C1FlexGrid)(panel, "FG_Std")
+      Host.Click(panel, "btnUpdate")
+      Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_Std")
       Assert.Equal({"Hardware failure electronics=True=", "Maintenance required=True=", "Cold start=True="}, Rows(grid).Take(3))
-      ClickWhenEnabled(panel, "btnResetAllFlags")
-      Assert.Equal("00000000", DeviceValue(host, "DIAG_HISTORY"))
+      Host.Click(panel, "btnResetAllFlags")
+      Assert.Equal("00000000", host.DeviceValue("DIAG_HISTORY"))
       Assert.StartsWith("Hardware failure electronics=False", Rows(grid)(0))
     End Using
   End Sub
@@ -104,8 +87,8 @@ Public Class DiagnosisTests
     Using host As New Host(True)
       host.Dtm.Items("ACCESS_LEVEL").Value = "0"
       Dim panel As Control = host.Open("DiagnosisHistory").FunctionControl
-      ClickWhenEnabled(panel, "btnUpdate")
-      Dim grid As C1FlexGrid = Find(Of C1FlexGrid)(panel, "FG_Std")
+      Host.Click(panel, "btnUpdate")
+      Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_Std")
       Edit(grid, 1, 2, "True")
       Assert.Equal({"Enter the service password first."}, host.Messages)
       Assert.False(CBool(grid(1, 2)))
@@ -118,11 +101,11 @@ Public Class DiagnosisTests
       host.Dtm.Device.Write("ACCESS_RIGHTS", "2")
       Dim panel As Control = host.Open("ParameterProtection").FunctionControl
       Host.Pump()
-      Assert.Equal({"Write locking active=True", "Service functions unlocked=False"}, Rows(Find(Of C1FlexGrid)(panel, "FG_Acc")).Take(2))
-      Find(Of Control)(panel, "prmWriteLocking").Controls.OfType(Of ComboBox)().First().SelectedIndex = 1
-      Assert.Equal("Deactivate", Find(Of Button)(panel, "btnWriteLocking").Text)
-      ClickWhenEnabled(panel, "btnWriteLocking")
-      Assert.Equal("2457", DeviceValue(host, "WRITE_LOCKING"))
+      Assert.Equal({"Write locking active=True", "Service functions unlocked=False"}, Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Acc")).Take(2))
+      Host.Find(Of Control)(panel, "prmWriteLocking").Controls.OfType(Of ComboBox)().First().SelectedIndex = 1
+      Assert.Equal("Deactivate", Host.Find(Of Button)(panel, "btnWriteLocking").Text)
+      Host.Click(panel, "btnWriteLocking")
+      Assert.Equal("2457", host.DeviceValue("WRITE_LOCKING"))
       Assert.Equal("Write locking is active.", host.Messages.Last())
     End Using
   End Sub
@@ -132,11 +115,11 @@ Public Class DiagnosisTests
     Using host As New Host(True)
       Dim panel As Control = host.Open("Alarms").FunctionControl
       Host.Pump()
-      Dim grid As C1FlexGrid = Find(Of C1FlexGrid)(panel, "FG_AlarmSum")
+      Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_AlarmSum")
       Assert.Equal("Upper limit alarm=True=38", Rows(grid)(0))
       Assert.Equal("Upper limit warning=False=36", Rows(grid)(1))
       Assert.Equal("Limit [m3/h]", Convert.ToString(grid(0, 2)))
-      Assert.Contains("Flow", Find(Of Label)(panel, "lblHeader").Text)
+      Assert.Contains("Flow", Host.Find(Of Label)(panel, "lblHeader").Text)
     End Using
   End Sub
 End Class

@@ -4,11 +4,6 @@ Imports MIDETRA.DTM.GUI.Interface
 
 ''' <summary>Jobs J6-J9: action area, events from the DTM and the frame, navigation, assembly resolving.</summary>
 Public Class GuiTests
-  Private Shared Sub Click(ByVal aControl As Control, ByVal aButton As String)
-    CType(aControl.Controls.Find(aButton, True)(0), Button).PerformClick()
-    Host.Pump()
-  End Sub
-
   Private Shared Sub MakeInvalid(ByVal aControl As CJaldetoActiveXInterface)
     Dim entry As Control = aControl.FunctionControl.Controls.Find("tbx_ServicePassword", True)(0)
     AddHandler entry.Validating, Sub(sender, e) e.Cancel = True
@@ -20,7 +15,7 @@ Public Class GuiTests
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
       host.Dtm.Items("SERVICE_MODE").Value = "1"
       host.Answers.Enqueue(DialogResult.No)
-      Click(control, "btnCancel")
+      Host.Click(control, "btnCancel")
       Assert.Equal({"Apply the changed values to the data set?"}, host.Messages)
       Assert.Equal("0", host.Dtm.Items("SERVICE_MODE").Value)
       Assert.Equal({control.InvokeId}, host.Closed)
@@ -33,7 +28,7 @@ Public Class GuiTests
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
       host.Dtm.Items("SERVICE_MODE").Value = "1"
       host.Answers.Enqueue(DialogResult.Cancel)
-      Click(control, "btnCancel")
+      Host.Click(control, "btnCancel")
       Assert.Equal("1", host.Dtm.Items("SERVICE_MODE").Value)
       Assert.Empty(host.Closed)
     End Using
@@ -45,7 +40,7 @@ Public Class GuiTests
       host.Dtm.DataSetPath = IO.Path.GetTempFileName()
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
       host.Dtm.Items("SERVICE_MODE").Value = "1"
-      Click(control, "btnOK")
+      Host.Click(control, "btnOK")
       Assert.Empty(host.Messages)
       Assert.Equal(InstanceDataSetStates.Stored, control.InstanceDataSetState)
       Assert.Equal({control.InvokeId}, host.Closed)
@@ -56,7 +51,7 @@ Public Class GuiTests
         Assert.Equal("1", other.Dtm.Items("SERVICE_MODE").Value)
       End Using
       ' Applied values are the new baseline: Cancel now asks nothing.
-      Click(control, "btnCancel")
+      Host.Click(control, "btnCancel")
       Assert.Empty(host.Messages)
     End Using
   End Sub
@@ -68,11 +63,11 @@ Public Class GuiTests
       MakeInvalid(control)
       host.Dtm.Items("SERVICE_MODE").Value = "1"
       host.Answers.Enqueue(DialogResult.Cancel)
-      Click(control, "btnApply")
+      Host.Click(control, "btnApply")
       Assert.Equal({"Some values are not valid. Apply them anyway?"}, host.Messages)
       Assert.Equal(InstanceDataSetStates.Allocated, control.InstanceDataSetState)
       host.Answers.Enqueue(DialogResult.No)
-      Click(control, "btnCancel")
+      Host.Click(control, "btnCancel")
       Assert.Equal("Some changed values are not valid. Apply them to the data set anyway?", host.Messages(1))
       Assert.Equal("0", host.Dtm.Items("SERVICE_MODE").Value)
     End Using
@@ -84,10 +79,10 @@ Public Class GuiTests
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
       host.Dtm.Items("SERVICE_MODE").Value = "1"
       host.Dtm.SetForeignLock(True)
-      Click(control, "btnCancel")
+      Host.Click(control, "btnCancel")
       host.Dtm.SetForeignLock(False)
       host.Dtm.Connect()
-      Click(control, "btnCancel")
+      Host.Click(control, "btnCancel")
       Assert.Empty(host.Messages.Where(Function(m) m.StartsWith("Apply")))
       Assert.Equal("1", host.Dtm.Items("SERVICE_MODE").Value)
       Assert.Equal(2, host.Closed.Count)

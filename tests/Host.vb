@@ -72,6 +72,24 @@ Public Class Host
     Return text
   End Function
 
+  Public Shared Function Find(Of T As Control)(ByVal aControl As Control, ByVal aName As String) As T
+    Return CType(aControl.Controls.Find(aName, True)(0), T)
+  End Function
+
+  ''' <summary>Clicks a button as soon as it is enabled and waits until it is enabled again.</summary>
+  Public Shared Sub Click(ByVal aControl As Control, ByVal aButton As String)
+    Dim button As Button = Find(Of Button)(aControl, aButton)
+    Pump(Function() button.Enabled)
+    button.PerformClick()
+    Pump(Function() button.Enabled)
+  End Sub
+
+  Public Function DeviceValue(ByVal aItem As String) As String
+    Dim value As String = Nothing
+    Dtm.Device.Read(aItem, value)
+    Return value
+  End Function
+
   Public Sub Dispose() Implements IDisposable.Dispose
     For Each window As Form In m_Windows
       For Each control As CJaldetoActiveXInterface In window.Controls.OfType(Of CJaldetoActiveXInterface)()

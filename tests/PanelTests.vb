@@ -4,24 +4,15 @@ Imports JALDETO.GUI.Controls
 
 ''' <summary>Jobs J10-J23: the private panels of part 004, opened from the data model with the device online.</summary>
 Public Class PanelTests
-  Friend Shared Function Find(Of T As Control)(ByVal aControl As Control, ByVal aName As String) As T
-    Return CType(aControl.Controls.Find(aName, True)(0), T)
-  End Function
-
-  Friend Shared Sub Click(ByVal aControl As Control, ByVal aButton As String)
-    Find(Of Button)(aControl, aButton).PerformClick()
-    Host.Pump()
-  End Sub
-
   <Fact>
   Public Sub J10_ServicePasswordUnlocksTheServiceMode()
     Using host As New Host()
       Dim panel As Control = host.Open("DTMPassword").FunctionControl
-      Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "wrong"
-      Click(panel, "btn_ApplyPasswd")
+      Host.Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "wrong"
+      Host.Click(panel, "btn_ApplyPasswd")
       Assert.Equal("0", host.Dtm.Items("SERVICE_MODE").Value)
-      Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "cdf"
-      Click(panel, "btn_ApplyPasswd")
+      Host.Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "cdf"
+      Host.Click(panel, "btn_ApplyPasswd")
       Assert.Equal("1", host.Dtm.Items("SERVICE_MODE").Value)
       Assert.Equal({"The service password is not valid.", "The service functions are available now."}, host.Messages)
     End Using
@@ -32,14 +23,14 @@ Public Class PanelTests
     Using host As New Host(True)
       Dim panel As Control = host.Open("Measurement").FunctionControl
       Host.Pump()
-      Assert.Equal("12.5", Find(Of CParameterControl)(panel, "pcOutVal").Value)
-      Assert.Equal("m3/h", Find(Of CParameterControl)(panel, "pcOutVal").Unit)
-      Assert.Equal("Good", Find(Of CParameterControl)(panel, "cpOutQuality").Proc)
+      Assert.Equal("12.5", Host.Find(Of CParameterControl)(panel, "pcOutVal").Value)
+      Assert.Equal("m3/h", Host.Find(Of CParameterControl)(panel, "pcOutVal").Unit)
+      Assert.Equal("Good", Host.Find(Of CParameterControl)(panel, "cpOutQuality").Proc)
       host.Dtm.Device.Write("AI_OUT_VALUE", "20")
-      Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = True
-      Host.Pump(Function() Find(Of CParameterControl)(panel, "pcOutVal").Value = "20")
-      Assert.Equal("20", Find(Of CParameterControl)(panel, "pcOutVal").Value)
-      Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = False
+      Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = True
+      Host.Pump(Function() Host.Find(Of CParameterControl)(panel, "pcOutVal").Value = "20")
+      Assert.Equal("20", Host.Find(Of CParameterControl)(panel, "pcOutVal").Value)
+      Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = False
       Host.Pump()
     End Using
   End Sub
@@ -48,9 +39,9 @@ Public Class PanelTests
   Public Sub J12_BmcpIsDecoded()
     Using host As New Host()
       Dim panel As Control = host.Open("BMCP").FunctionControl
-      Assert.Equal("0x2C", Find(Of TextBox)(panel, "txtSI_Flag").Text)
-      Assert.Equal("0x4531", Find(Of TextBox)(panel, "txtIdent_Number").Text)
-      Assert.Equal("0x944284858142848581", Find(Of TextBox)(panel, "txtConfigData").Text)
+      Assert.Equal("0x2C", Host.Find(Of TextBox)(panel, "txtSI_Flag").Text)
+      Assert.Equal("0x4531", Host.Find(Of TextBox)(panel, "txtIdent_Number").Text)
+      Assert.Equal("0x944284858142848581", Host.Find(Of TextBox)(panel, "txtConfigData").Text)
     End Using
   End Sub
 
@@ -58,8 +49,8 @@ Public Class PanelTests
   Public Sub J13_IdentAndMaintenanceRecordIsRead()
     Using host As New Host(True)
       Dim panel As Control = host.Open("IdentAndMaintenance").FunctionControl
-      Host.Pump(Function() Find(Of CParameterControl)(panel, "prm_IM0_OrderID").Value = "PA-FLOW-100")
-      Assert.Equal("PA-FLOW-100", Find(Of CParameterControl)(panel, "prm_IM0_OrderID").Value)
+      Host.Pump(Function() Host.Find(Of CParameterControl)(panel, "prm_IM0_OrderID").Value = "PA-FLOW-100")
+      Assert.Equal("PA-FLOW-100", Host.Find(Of CParameterControl)(panel, "prm_IM0_OrderID").Value)
       Dim selector As String = Nothing
       host.Dtm.Device.Read("IM_SELECTOR", selector)
       Assert.Equal(CStr(&H8000000 + 65000), selector)
