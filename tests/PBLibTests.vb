@@ -1,5 +1,6 @@
 Imports Xunit
 Imports JALDETO.GUI.Controls
+Imports MIDETRA.DTM.GUI.Interface
 
 ''' <summary>Jobs J32-J37: the PBLib panels, created by the data model like the DTM's own.</summary>
 Public Class PBLibTests
@@ -45,8 +46,11 @@ Public Class PBLibTests
     Using host As New Host(True)
       Dim panel As Control = host.Open("ResetTotalizer2").FunctionControl
       Assert.Equal("Reset totalizer", Host.Find(Of Label)(panel, "lbl_HeadLine").Text)
+      Dim control As DtmMainLib.GUI.CJaldetoActiveXInterface = CType(panel.Parent.Parent, DtmMainLib.GUI.CJaldetoActiveXInterface)
       Host.Click(panel, "btn_Execute")
       Assert.Equal("1", host.DeviceValue("TOT_SET_TOT"))
+      Assert.Equal(control.InvokeId, control.LastDone)
+      Assert.Equal(CommunicationInProgressStates.CommunicationNotInProgress, control.CommunicationInProgressState)
     End Using
   End Sub
 

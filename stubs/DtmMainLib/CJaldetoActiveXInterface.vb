@@ -104,7 +104,9 @@ Namespace DtmMainLib.GUI
     Private Sub OnReadWriteRequested(ByVal sender As Object, ByVal e As ReadWriteRequestedEventArgs)
       If m_Dtm.Device Is Nothing OrElse m_Args.Length = 0 Then Return
       m_Dtm.SetCommunicationInProgress(True)
+      m_Dtm.NotifyObservers(IGUIObserver.GuiManEventType.ProcessProgressChanged, New Object() {InvokeId, 0S, False})
       Dim code As Byte = m_Dtm.Device.Write(m_Args(0).CommunicationItem, e.Value)
+      m_Dtm.NotifyObservers(IGUIObserver.GuiManEventType.ProcessProgressChanged, New Object() {InvokeId, 100S, False})
       m_Dtm.SetCommunicationInProgress(False)
       m_Gui.GUIEvent(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.DoneWriteParameter, New Object() {InvokeId, code = 0})
     End Sub
