@@ -91,4 +91,17 @@ Public Class SimulationTests
       Assert.Equal({"1", "2.5"}, {host.DeviceValue("TB_SIM_MODE"), host.DeviceValue("TB_SIM_VALUE")})
     End Using
   End Sub
+
+  <Fact>
+  Public Sub J17_HexEntriesAreChecked()
+    Using host As New Host(True)
+      Dim panel As Control = host.Open("Simulation_TB").FunctionControl
+      Host.Click(panel, "btnRead")
+      SelectMode(panel, 1)
+      Host.Find(Of TextBox)(panel, "tbxSimStatus").Text = "0xzz"
+      host.Answers.Enqueue(DialogResult.No)
+      CType(panel, ContainerControl).ValidateChildren()
+      Assert.StartsWith("The entry is not a hex number.", host.Messages(0))
+    End Using
+  End Sub
 End Class
