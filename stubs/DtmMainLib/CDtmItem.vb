@@ -22,14 +22,8 @@ Namespace DtmMainLib.DtmMain
     Public ReadOnly Property DefaultValue() As String Implements IFunctionArgument.DefaultValue
     Public ReadOnly Property Unit() As String Implements IFunctionArgument.Unit
     Public ReadOnly Property CommunicationItem() As String Implements IFunctionArgument.CommunicationItem
-    Public Property DataSource() As TDataSource = TDataSource.e_Template
+    Public ReadOnly Property DataSource() As TDataSource = TDataSource.e_Template Implements IFunctionArgument.DataSource
     Public Property TreeItemFlags() As TTreeItemFlags Implements IFunctionArgument.TreeItemFlags
-
-    Private ReadOnly Property IFunctionArgument_DataSource() As TDataSource Implements IFunctionArgument.DataSource
-      Get
-        Return DataSource
-      End Get
-    End Property
 
     ''' <summary>The value as a number; hex values are written "0x..", and a text that is no number counts 0.</summary>
     Public Property DoubleValue() As Double Implements IFunctionArgument.DoubleValue

@@ -70,12 +70,16 @@ Namespace DtmMainLib.DtmMain
       Return Nothing
     End Function
 
+    ''' <summary>The class a function row names, loaded from its assembly in the install folder.</summary>
+    Private Function FunctionType(ByVal aRow As DataRow) As Type
+      Return New CPrivateFunction().AssemblyResolve(InstallPath, Field(aRow, "Assembly")).GetType(Field(aRow, "Type"), True)
+    End Function
+
     ''' <summary>True for a function that computes (a method not returning a panel), False for one that opens a panel.</summary>
     Public Function IsDataFunction(ByVal aFunctionId As String) As Boolean
       Dim row As DataRow = FindFunction(aFunctionId)
       If Field(row, "Method") = "" Then Return False
-      Dim t As Type = New CPrivateFunction().AssemblyResolve(InstallPath, Field(row, "Assembly")).GetType(Field(row, "Type"), True)
-      Return Not GetType(IExternGUIControl).IsAssignableFrom(t.GetMethod(Field(row, "Method")).ReturnType)
+      Return Not GetType(IExternGUIControl).IsAssignableFrom(FunctionType(row).GetMethod(Field(row, "Method")).ReturnType)
     End Function
 
     ''' <summary>The function's arguments, built from the data set's items.</summary>
@@ -94,8 +98,7 @@ Namespace DtmMainLib.DtmMain
     Public Function InvokeFunction(ByVal aFunctionId As String, Optional ByVal aAction As TCurrentAction = TCurrentAction.NO_ACTION) As Object
       Dim row As DataRow = FindFunction(aFunctionId)
       If row Is Nothing Then Throw New ArgumentException("Unknown function " & aFunctionId)
-      Dim asm As Reflection.Assembly = New CPrivateFunction().AssemblyResolve(InstallPath, Field(row, "Assembly"))
-      Dim t As Type = asm.GetType(Field(row, "Type"), True)
+      Dim t As Type = FunctionType(row)
       Dim args() As Object = {GetArguments(aFunctionId), CType(Me, IAppEnvironment)}
       If aAction = TCurrentAction.NO_ACTION AndAlso Field(row, "Action") <> "" Then aAction = CType([Enum].Parse(GetType(TCurrentAction), Field(row, "Action")), TCurrentAction)
       m_CurrentAction = aAction

@@ -28,14 +28,13 @@ Namespace C1.Win.C1FlexGrid
   End Class
 
   Public Class CellStyleCollection
-    Private ReadOnly m_Styles As New Dictionary(Of String, CellStyle)
+    ''' <summary>A new style, copied from the one given (if any); the name only labels it.</summary>
     Public Function Add(ByVal aName As String, ByVal aBasedOn As CellStyle) As CellStyle
       Dim style As New CellStyle
       If aBasedOn IsNot Nothing Then
         style.TextAlign = aBasedOn.TextAlign
         style.BackColor = aBasedOn.BackColor
       End If
-      m_Styles(aName) = style
       Return style
     End Function
   End Class
