@@ -132,9 +132,10 @@ Public Class DataFunctionTests
     Run("ChangeNominalSizeUnit", "100", "1019", "0")
     Assert.Equal("4", Value("ChangeNominalSizeUnit.0"))
     Run("PostEdit_CalType")
-    Assert.Equal({"1347", "1019", "1013"}, {Value("PostEdit_CalType.3"), Value("PostEdit_CalType.5"), Value("PostEdit_CalType.6")})
+    Assert.Equal({"1347", "1019", "1342"}, {Value("PostEdit_CalType.3"), Value("PostEdit_CalType.5"), Value("PostEdit_CalType.6")})
+    ' The second lower unit follows the default one only when that one moves.
     Run("PostEdit_SetCalType")
-    Assert.Equal({"21", "1013", "1342"}, {Value("PostEdit_SetCalType.0"), Value("PostEdit_SetCalType.3"), Value("PostEdit_SetCalType.5")})
+    Assert.Equal({"21", "1013", "1342", "1342"}, {Value("PostEdit_SetCalType.0"), Value("PostEdit_SetCalType.3"), Value("PostEdit_SetCalType.5"), Value("PostEdit_SetCalType.6")})
   End Sub
 
   <Fact>

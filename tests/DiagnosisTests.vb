@@ -8,13 +8,11 @@ Public Class DiagnosisTests
     Return Enumerable.Range(aGrid.Rows.Fixed, aGrid.Rows.Count - aGrid.Rows.Fixed).Select(Function(r) String.Join("=", Enumerable.Range(0, aGrid.Cols.Count).Select(Function(c) Convert.ToString(aGrid(r, c))))).ToArray()
   End Function
 
-  ''' <summary>Edits a cell as a user would: into edit mode, new text, out of edit mode.</summary>
-  Private Shared Sub Edit(ByVal aGrid As C1FlexGrid, ByVal aRow As Integer, ByVal aCol As Integer, ByVal aText As String)
+  ''' <summary>Clicks a cell (a check box) as a user would.</summary>
+  Private Shared Sub Click(ByVal aGrid As C1FlexGrid, ByVal aRow As Integer, ByVal aCol As Integer)
     Dim view As DataGridView = aGrid.Controls.OfType(Of DataGridView)().First()
     view.CurrentCell = view(aCol, aRow)
-    view.BeginEdit(True)
-    If view.EditingControl IsNot Nothing Then view.EditingControl.Text = aText
-    view.EndEdit()
+    GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New DataGridViewCellEventArgs(aCol, aRow)})
     Host.Pump()
   End Sub
 
@@ -44,9 +42,9 @@ Public Class DiagnosisTests
       ' Active bits come first: bit 47, the one whose filter may be changed, is in row 3.
       Assert.Equal("Extended diagnosis available=True=True", Rows(grid)(2))
       Assert.Equal("Cold start=False=True", Rows(grid)(5))
-      Edit(grid, 6, 2, "False")
+      Click(grid, 6, 2)
       Assert.Equal("True", Convert.ToString(grid(6, 2)))
-      Edit(grid, 3, 2, "False")
+      Click(grid, 3, 2)
       Assert.Equal("False", Convert.ToString(grid(3, 2)))
       Host.Click(panel, "btnWriteMasks")
       Assert.Equal("FFFFFFFFFF7FFFFF", host.DeviceValue("DIAG_STD_FILTER"))
@@ -72,6 +70,7 @@ Public Class DiagnosisTests
   <Fact>
   Public Sub J21_HistoryIsReadAndReset()
     Using host As New Host(True)
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       Dim panel As Control = host.Open("DiagnosisHistory").FunctionControl
       Host.Click(panel, "btnUpdate")
       Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_Std")
@@ -85,11 +84,10 @@ Public Class DiagnosisTests
   <Fact>
   Public Sub J21_MarkingNeedsTheServiceAccessLevel()
     Using host As New Host(True)
-      host.Dtm.Items("ACCESS_LEVEL").Value = "0"
       Dim panel As Control = host.Open("DiagnosisHistory").FunctionControl
       Host.Click(panel, "btnUpdate")
       Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_Std")
-      Edit(grid, 1, 2, "True")
+      Click(grid, 1, 2)
       Assert.Equal({"Enter the service password first."}, host.Messages)
       Assert.False(CBool(grid(1, 2)))
     End Using

@@ -13,11 +13,11 @@ Public Class GuiTests
   Public Sub J6_CancelAsksAndNoRestoresTheRecordedValues()
     Using host As New Host()
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
-      host.Dtm.Items("SERVICE_MODE").Value = "1"
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       host.Answers.Enqueue(DialogResult.No)
       Host.Click(control, "btnCancel")
       Assert.Equal({"Apply the changed values to the data set?"}, host.Messages)
-      Assert.Equal("0", host.Dtm.Items("SERVICE_MODE").Value)
+      Assert.Equal("0", host.Dtm.Items("ACCESS_LEVEL").Value)
       Assert.Equal({control.InvokeId}, host.Closed)
     End Using
   End Sub
@@ -26,10 +26,10 @@ Public Class GuiTests
   Public Sub J6_CancelledPromptKeepsTheWindowAndTheValues()
     Using host As New Host()
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
-      host.Dtm.Items("SERVICE_MODE").Value = "1"
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       host.Answers.Enqueue(DialogResult.Cancel)
       Host.Click(control, "btnCancel")
-      Assert.Equal("1", host.Dtm.Items("SERVICE_MODE").Value)
+      Assert.Equal("1", host.Dtm.Items("ACCESS_LEVEL").Value)
       Assert.Empty(host.Closed)
     End Using
   End Sub
@@ -39,7 +39,7 @@ Public Class GuiTests
     Using host As New Host()
       host.Dtm.DataSetPath = IO.Path.GetTempFileName()
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
-      host.Dtm.Items("SERVICE_MODE").Value = "1"
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       Host.Click(control, "btnOK")
       Assert.Empty(host.Messages)
       Assert.Equal(InstanceDataSetStates.Stored, control.InstanceDataSetState)
@@ -48,7 +48,7 @@ Public Class GuiTests
       Using other As New Host()
         other.Dtm.DataSetPath = host.Dtm.DataSetPath
         other.Dtm.LoadDataSet()
-        Assert.Equal("1", other.Dtm.Items("SERVICE_MODE").Value)
+        Assert.Equal("1", other.Dtm.Items("ACCESS_LEVEL").Value)
       End Using
       ' Applied values are the new baseline: Cancel now asks nothing.
       Host.Click(control, "btnCancel")
@@ -61,7 +61,7 @@ Public Class GuiTests
     Using host As New Host()
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
       MakeInvalid(control)
-      host.Dtm.Items("SERVICE_MODE").Value = "1"
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       host.Answers.Enqueue(DialogResult.Cancel)
       Host.Click(control, "btnApply")
       Assert.Equal({"Some values are not valid. Apply them anyway?"}, host.Messages)
@@ -69,7 +69,7 @@ Public Class GuiTests
       host.Answers.Enqueue(DialogResult.No)
       Host.Click(control, "btnCancel")
       Assert.Equal("Some changed values are not valid. Apply them to the data set anyway?", host.Messages(1))
-      Assert.Equal("0", host.Dtm.Items("SERVICE_MODE").Value)
+      Assert.Equal("0", host.Dtm.Items("ACCESS_LEVEL").Value)
     End Using
   End Sub
 
@@ -77,14 +77,14 @@ Public Class GuiTests
   Public Sub J6_ForeignLockedOrOnlineDataClosesWithoutAsking()
     Using host As New Host()
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
-      host.Dtm.Items("SERVICE_MODE").Value = "1"
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       host.Dtm.SetForeignLock(True)
       Host.Click(control, "btnCancel")
       host.Dtm.SetForeignLock(False)
       host.Dtm.Connect()
       Host.Click(control, "btnCancel")
       Assert.Empty(host.Messages.Where(Function(m) m.StartsWith("Apply")))
-      Assert.Equal("1", host.Dtm.Items("SERVICE_MODE").Value)
+      Assert.Equal("1", host.Dtm.Items("ACCESS_LEVEL").Value)
       Assert.Equal(2, host.Closed.Count)
     End Using
   End Sub

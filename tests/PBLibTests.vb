@@ -7,7 +7,7 @@ Public Class PBLibTests
   ''' <summary>Opens the reset panel and lets the frame carry out its resets, as FrameHost does.</summary>
   Private Shared Function OpenResetTotalizer(ByVal aHost As Host) As PBLib.CCtrlResetTot
     Dim panel As PBLib.CCtrlResetTot = CType(aHost.Open("ResetTotalizer").FunctionControl, PBLib.CCtrlResetTot)
-    AddHandler panel.ResetEvent, Sub(sender, e) FrameHost.FrameHost.CarryOutReset(aHost.Dtm, e)
+    FrameHost.FrameHost.JoinResetTotalizer(aHost.Dtm, CType(panel.Parent.Parent, DtmMainLib.GUI.CJaldetoActiveXInterface))
     Return panel
   End Function
 
@@ -42,15 +42,23 @@ Public Class PBLibTests
   End Sub
 
   <Fact>
-  Public Sub J33_ResetRequestReachesTheDevice()
+  Public Sub J33_ResetTransfersTheRowsOfThePanel()
     Using host As New Host(True)
       Dim panel As Control = host.Open("ResetTotalizer2").FunctionControl
       Assert.Equal("Reset totalizer", Host.Find(Of Label)(panel, "lbl_HeadLine").Text)
       Dim control As DtmMainLib.GUI.CJaldetoActiveXInterface = CType(panel.Parent.Parent, DtmMainLib.GUI.CJaldetoActiveXInterface)
+      Dim totalizerFunction As ComboBox = Host.Find(Of Control)(panel, "pcl_TotalizerFunction").Controls.OfType(Of ComboBox)().First()
+      Assert.Equal({"Totalize", "Reset", "Preset"}, totalizerFunction.Items.Cast(Of String)())
+      totalizerFunction.SelectedIndex = 2
+      Host.Find(Of Control)(panel, "pcl_PresetValue").Controls.OfType(Of TextBox)().First().Text = "500"
       Host.Click(panel, "btn_Execute")
-      Assert.Equal("1", host.DeviceValue("TOT_SET_TOT"))
+      Assert.Equal({"2", "500"}, {host.DeviceValue("TOT_SET_TOT"), host.DeviceValue("TOT_PRESET_TOT")})
       Assert.Equal(control.InvokeId, control.LastDone)
       Assert.Equal(CommunicationInProgressStates.CommunicationNotInProgress, control.CommunicationInProgressState)
+      ' Offline the panel takes no more resets.
+      host.Dtm.Disconnect()
+      Host.Pump()
+      Assert.False(Host.Find(Of Button)(panel, "btn_Execute").Enabled)
     End Using
   End Sub
 

@@ -10,10 +10,10 @@ Public Class PanelTests
       Dim panel As Control = host.Open("DTMPassword").FunctionControl
       Host.Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "wrong"
       Host.Click(panel, "btn_ApplyPasswd")
-      Assert.Equal("0", host.Dtm.Items("SERVICE_MODE").Value)
+      Assert.Equal("0", host.Dtm.Items("ACCESS_LEVEL").Value)
       Host.Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "cdf"
       Host.Click(panel, "btn_ApplyPasswd")
-      Assert.Equal("1", host.Dtm.Items("SERVICE_MODE").Value)
+      Assert.Equal("1", host.Dtm.Items("ACCESS_LEVEL").Value)
       Assert.Equal({"The service password is not valid.", "The service functions are available now."}, host.Messages)
     End Using
   End Sub

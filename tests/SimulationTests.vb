@@ -62,6 +62,7 @@ Public Class SimulationTests
   <Fact>
   Public Sub J16_PhysicalBlockDiagnosisSimulationIsWritten()
     Using host As New Host(True)
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       Dim panel As Control = host.Open("Simulation_PB").FunctionControl
       Host.Click(panel, "btnRead")
       SelectMode(panel, 1)
@@ -84,6 +85,7 @@ Public Class SimulationTests
   <Fact>
   Public Sub J17_TransducerBlockSimulationIsWritten()
     Using host As New Host(True)
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
       Dim panel As Control = host.Open("Simulation_TB").FunctionControl
       Host.Click(panel, "btnRead")
       SelectMode(panel, 1)

@@ -11,7 +11,7 @@ Public Module FrameHost
 
   Function Main(ByVal args() As String) As Integer
     If args.Length > 0 AndAlso (args(0) = "--register" OrElse args(0) = "--unregister") Then
-      Dim controlType As Type = CreateObject("pa45d601_1_00.CDtmGUIControl").GetType()
+      Dim controlType As Type = GetType(pa45d601_1_00.CDtmGUIControl)
       Dim attribute As Type = If(args(0) = "--register", GetType(ComRegisterFunctionAttribute), GetType(ComUnregisterFunctionAttribute))
       For Each method As Reflection.MethodInfo In controlType.GetMethods()
         If method.IsDefined(attribute, False) Then method.Invoke(Nothing, New Object() {controlType})
@@ -24,19 +24,23 @@ Public Module FrameHost
     m_Dtm.RTContext = New Object()
     m_Dtm.DataSetPath = IO.Path.Combine(Environment.CurrentDirectory, "pa45d601.dataset.xml")
     If IO.File.Exists(m_Dtm.DataSetPath) Then m_Dtm.LoadDataSet()
-    AddHandler m_Dtm.OpenRequested, Sub(functionId, nodeId) OpenFunction(functionId)
+    AddHandler m_Dtm.OpenRequested, Sub(functionId, nodeId) OpenFunction(functionId, nodeId)
     AddHandler m_Dtm.CloseRequested, Sub(invokeId) If m_Windows.ContainsKey(invokeId) Then m_Windows(invokeId).Close()
 
     For Each row As DataRow In m_Dtm.Functions
       Console.WriteLine(row("ID") & vbTab & row("Name"))
     Next
 
+    If args.Length > 0 AndAlso m_Dtm.FindFunction(args(0)) Is Nothing Then
+      Console.Error.WriteLine("Unknown function " & args(0))
+      Return 1
+    End If
     If args.Length > 0 AndAlso m_Dtm.IsDataFunction(args(0)) Then Return RunDataFunction(args)
 
     Dim frame As New Form With {.Text = "FrameHost", .Width = 300, .Height = 520}
     Dim list As New ListBox With {.Dock = DockStyle.Fill}
     For Each row As DataRow In m_Dtm.Functions
-      list.Items.Add(row("ID"))
+      If Not m_Dtm.IsDataFunction(CStr(row("ID"))) Then list.Items.Add(row("ID"))
     Next
     AddHandler list.DoubleClick, Sub() If list.SelectedItem IsNot Nothing Then OpenFunction(CStr(list.SelectedItem))
     Dim online As New CheckBox With {.Text = "Online", .Dock = DockStyle.Top, .Name = "chkOnline"}
@@ -53,25 +57,39 @@ Public Module FrameHost
     Return 0
   End Function
 
-  ''' <summary>Opens the GUI control for a function in a window of its own.</summary>
-  Private Sub OpenFunction(ByVal aFunctionId As String)
+  ''' <summary>Opens the GUI control for a function in a window of its own and selects the node, if one is given.</summary>
+  Private Sub OpenFunction(ByVal aFunctionId As String, Optional ByVal aNodeId As String = Nothing)
     Dim control As CJaldetoActiveXInterface = CType(CreateObject("pa45d601_1_00.CDtmGUIControl"), CJaldetoActiveXInterface)
-    Dim window As New Form With {.Text = aFunctionId, .ClientSize = control.Size}
+    Dim window As New FunctionWindow With {.Text = aFunctionId, .ClientSize = control.Size}
     control.Dock = DockStyle.Fill
     window.Controls.Add(control)
     window.Show()
     If Not control.Init(m_Dtm, aFunctionId) Then Console.WriteLine("Init of " & aFunctionId & " failed")
     m_Windows(control.InvokeId) = window
-    Dim resetTotalizer As PBLib.CCtrlResetTot = TryCast(control.FunctionControl, PBLib.CCtrlResetTot)
-    If resetTotalizer IsNot Nothing Then
-      resetTotalizer.SetLanguage(New JALDETO.GUI.CJaldetoPrivateGUITranslator(m_Dtm, "PBLib"))
-      AddHandler resetTotalizer.ResetEvent, Sub(sender, e) CarryOutReset(m_Dtm, e)
-    End If
-    AddHandler window.FormClosing, Sub(sender, e)
-                                     m_Windows.Remove(control.InvokeId)
-                                     control.CloseGUI()
-                                   End Sub
+    JoinResetTotalizer(m_Dtm, control)
+    If Not String.IsNullOrEmpty(aNodeId) Then m_Dtm.NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.NodeSelected, aFunctionId & ":" & aNodeId)
+    AddHandler window.FormClosed, Sub(sender, e)
+                                    m_Windows.Remove(control.InvokeId)
+                                    control.CloseGUI()
+                                  End Sub
   End Sub
+
+  ''' <summary>The reset panel is no DTM panel: the frame translates it, carries out its resets and brings it up to date.</summary>
+  Public Sub JoinResetTotalizer(ByVal aDtm As CDtmMainPrototypeProfibus, ByVal aControl As CJaldetoActiveXInterface)
+    Dim resetTotalizer As PBLib.CCtrlResetTot = TryCast(aControl.FunctionControl, PBLib.CCtrlResetTot)
+    If resetTotalizer Is Nothing Then Return
+    resetTotalizer.SetLanguage(New JALDETO.GUI.CJaldetoPrivateGUITranslator(aDtm, "PBLib"))
+    AddHandler resetTotalizer.ResetEvent, Sub(sender, e) CarryOutReset(aDtm, e)
+    AddHandler aControl.ControlUpdated, Sub() resetTotalizer.UpdateCtrl(aDtm.GetArguments(aControl.FunctionId), aDtm)
+  End Sub
+
+  ''' <summary>The window of a function: closing it validates only what a user can reach.</summary>
+  Private Class FunctionWindow
+    Inherits Form
+    Public Overrides Function ValidateChildren() As Boolean
+      Return ValidateChildren(ValidationConstraints.Visible Or ValidationConstraints.Enabled)
+    End Function
+  End Class
 
   ''' <summary>Carries out a totalizer reset on the device: the preset value first when presetting, then the action.</summary>
   Public Sub CarryOutReset(ByVal aDtm As CDtmMainPrototypeProfibus, ByVal e As PBLib.CCtrlResetTot.ResetEventArg)

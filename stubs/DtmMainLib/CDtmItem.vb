@@ -18,11 +18,24 @@ Namespace DtmMainLib.DtmMain
 
     Public ReadOnly Property ID() As String Implements IFunctionArgument.ID
     Public ReadOnly Property Name() As String Implements IFunctionArgument.Name
+    Public Event ValueChanged(ByVal aItem As CDtmItem)
+    Private m_Value As String
+
     Public Property Value() As String Implements IFunctionArgument.Value
+      Get
+        Return m_Value
+      End Get
+      Set(ByVal aValue As String)
+        If aValue = m_Value Then Return
+        m_Value = aValue
+        RaiseEvent ValueChanged(Me)
+      End Set
+    End Property
     Public ReadOnly Property DefaultValue() As String Implements IFunctionArgument.DefaultValue
     Public ReadOnly Property Unit() As String Implements IFunctionArgument.Unit
     Public ReadOnly Property CommunicationItem() As String Implements IFunctionArgument.CommunicationItem
-    Public ReadOnly Property DataSource() As TDataSource = TDataSource.e_Template Implements IFunctionArgument.DataSource
+    ''' <summary>The template until the value is read from the device.</summary>
+    Public Property DataSource() As TDataSource = TDataSource.e_Template Implements IFunctionArgument.DataSource
     Public Property TreeItemFlags() As TTreeItemFlags Implements IFunctionArgument.TreeItemFlags
 
     ''' <summary>The value as a number; hex values are written "0x..", and a text that is no number counts 0.</summary>

@@ -5,13 +5,14 @@ Imports System.IO
 Imports MIDETRA.DTM.[Global].Tracing
 Imports MIDETRA.DTM.GUI.[Interface]
 Imports MIDETRA.DTM.GUI.[Interface].Remoting
+Imports MIDETRA.DTM.GUI.ParameterControl
 Imports MIDETRA.DTM.Model.DataModel
 Imports MIDETRA.DTM.PrivateFunctions
 Imports MIDETRA.DTM.DeviceDTM.Presentation
 
 Namespace DtmMainLib.DtmMain
   Public Class CDtmMainPrototypeProfibus
-    Implements IGUIDataServer, IGUIMirror, IGUIDataState, IGUICommunicator, IGUIAppEnvironment, IAppEnvironment
+    Implements IGUIDataServer, IGUIMirror, IGUIDataState, IGUICommunicator, IGUIAppEnvironment, IAppEnvironment, IParameterSource
 
     Public ReadOnly InstallPath As String
     Public ReadOnly Tracer As New CMethodTracer
@@ -41,6 +42,7 @@ Namespace DtmMainLib.DtmMain
       For Each row As DataRow In DataModel.Tables("Item").Rows
         Dim item As New CDtmItem(Field(row, "ID"), Field(row, "Name"), Field(row, "Default"), Field(row, "Unit"), Field(row, "CommItem"))
         Items(item.ID) = item
+        AddHandler item.ValueChanged, AddressOf OnItemChanged
       Next
       m_Observers(MIDETRA.DTM.GUI.Interface.IGUIObserver.eControlingContext.ebcFdt10CommLock) = New List(Of MIDETRA.DTM.GUI.Interface.IGUIObserver)
       m_Observers(MIDETRA.DTM.GUI.Interface.IGUIObserver.eControlingContext.ebcFdt10LifeCycleLock) = New List(Of MIDETRA.DTM.GUI.Interface.IGUIObserver)
@@ -50,6 +52,12 @@ Namespace DtmMainLib.DtmMain
       If Not aRow.Table.Columns.Contains(aColumn) OrElse aRow.IsNull(aColumn) Then Return ""
       Return CStr(aRow(aColumn))
     End Function
+
+    ''' <summary>A value the DTM holds itself (no communication item) changed: every GUI brings its view up to
+    ''' date. Device values are the business of the panel that transfers them.</summary>
+    Private Sub OnItemChanged(ByVal aItem As CDtmItem)
+      If aItem.CommunicationItem = "" Then NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.PropertiesUpdateRequested)
+    End Sub
 
     Public Overridable Sub AboutDialog()
       FrameDialog.Invoke("Device Type Manager", "About this DTM", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
@@ -125,13 +133,13 @@ Namespace DtmMainLib.DtmMain
     Public Sub Connect()
       m_Device = New Global.Device.CPADevice(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Global.Device.CPADevice).Assembly.CodeBase).LocalPath), "Device.xml"))
       m_Device.openConnection(TValidateType.vtNone)
-      NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.UpdateGUI)
+      NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.ContextChanged)
     End Sub
 
     Public Sub Disconnect()
       If m_Device IsNot Nothing Then m_Device.closeConnection()
       m_Device = Nothing
-      NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.UpdateGUI)
+      NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.ContextChanged)
     End Sub
 
     Public Sub SetForeignLock(ByVal aLocked As Boolean)
@@ -258,6 +266,20 @@ Namespace DtmMainLib.DtmMain
         If Field(row, "Key") = aKey Then Return Field(row, "Text")
       Next
       Return aKey
+    End Function
+#End Region
+
+#Region " IParameterSource "
+    Public Function GetParameter(ByVal aId As String) As IFunctionArgument Implements IParameterSource.GetParameter
+      Return If(Items.ContainsKey(aId), Items(aId), Nothing)
+    End Function
+
+    ''' <summary>The value table that the item's Table column names.</summary>
+    Public Function GetValueTable(ByVal aId As String) As DataTable Implements IParameterSource.GetValueTable
+      For Each row As DataRow In DataModel.Tables("Item").Rows
+        If Field(row, "ID") = aId AndAlso Field(row, "Table") <> "" Then Return DataModel.Tables(Field(row, "Table"))
+      Next
+      Return Nothing
     End Function
 #End Region
 

@@ -100,12 +100,16 @@ Namespace DtmMainLib.GUI
       m_Dtm.NotifyObservers(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.PropertiesUpdateRequested, Nothing, m_Gui)
     End Sub
 
-    ''' <summary>A write-only transfer of the given value to the device, for the function's first argument.</summary>
+    ''' <summary>A write-only transfer of the function's data to the device: the values of its other arguments
+    ''' first, then argument 0, the command that uses them (e.g. the preset value, then the totalizer function).</summary>
     Private Sub OnReadWriteRequested(ByVal sender As Object, ByVal e As ReadWriteRequestedEventArgs)
       If m_Dtm.Device Is Nothing OrElse m_Args.Length = 0 Then Return
       m_Dtm.SetCommunicationInProgress(True)
       m_Dtm.NotifyObservers(IGUIObserver.GuiManEventType.ProcessProgressChanged, New Object() {InvokeId, 0S, False})
-      Dim code As Byte = m_Dtm.Device.Write(m_Args(0).CommunicationItem, e.Value)
+      Dim code As Byte = 0
+      For Each arg As IFunctionArgument In m_Args.Skip(1).Concat({m_Args(0)})
+        If code = 0 AndAlso arg.CommunicationItem <> "" Then code = m_Dtm.Device.Write(arg.CommunicationItem, arg.Value)
+      Next
       m_Dtm.NotifyObservers(IGUIObserver.GuiManEventType.ProcessProgressChanged, New Object() {InvokeId, 100S, False})
       m_Dtm.SetCommunicationInProgress(False)
       m_Gui.GUIEvent(MIDETRA.DTM.GUI.Interface.IGUIObserver.GuiManEventType.DoneWriteParameter, New Object() {InvokeId, code = 0})
@@ -113,9 +117,9 @@ Namespace DtmMainLib.GUI
 
     Private m_Valid As Boolean = True
 
-    ''' <summary>Validates the entries of the function's control, as WinForms validation does.</summary>
+    ''' <summary>Validates the entries of the function's control that a user can reach, as WinForms validation does.</summary>
     Public Overrides Function ValidateGUIControl() As Boolean
-      m_Valid = ValidateChildren()
+      m_Valid = ValidateChildren(ValidationConstraints.Visible Or ValidationConstraints.Enabled)
       Return m_Valid
     End Function
 
@@ -125,8 +129,23 @@ Namespace DtmMainLib.GUI
       End Get
     End Property
 
+    ''' <summary>Raised when the docked control is to be brought up to date; the frame does it for a control that is no IExternGUIControl.</summary>
+    Public Event ControlUpdated As EventHandler
+
     Public Overrides Sub UpdateGUIControl(ByVal aUpdateAll As Boolean)
       If m_Extern IsNot Nothing Then m_Extern.UpdateDataToExternalControl(m_Args, m_Dtm)
+      RaiseEvent ControlUpdated(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>A locked GUI shows its data but takes no edits.</summary>
+    Public Overrides Sub GuiLock()
+      MyBase.GuiLock()
+      m_Body.Enabled = False
+    End Sub
+
+    Public Overrides Sub GuiUnLock()
+      MyBase.GuiUnLock()
+      m_Body.Enabled = True
     End Sub
 
     Public Overrides Sub DoApplyToDataSource()

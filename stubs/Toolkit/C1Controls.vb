@@ -100,11 +100,8 @@ Namespace C1.Win.C1FlexGrid
         m_Grid.View.RowTemplate.Height = aValue
       End Set
     End Property
-    Public WriteOnly Property MinSize() As Integer
-      Set(ByVal aValue As Integer)
-        m_Grid.View.RowTemplate.MinimumHeight = Math.Max(2, aValue)
-      End Set
-    End Property
+    ''' <summary>Only limits the resizing of rows, which this grid does not offer.</summary>
+    Public Property MinSize() As Integer
   End Class
 
   Public Class ColumnCollection
@@ -150,6 +147,18 @@ Namespace C1.Win.C1FlexGrid
       AddHandler View.CurrentCellDirtyStateChanged, Sub(sender, e) If View.IsCurrentCellDirty Then View.CommitEdit(DataGridViewDataErrorContexts.Commit)
       AddHandler View.CellValidating, AddressOf OnCellValidating
       AddHandler View.CellEndEdit, Sub(sender, e) RaiseEvent AfterEdit(Me, New RowColEventArgs(e.RowIndex, e.ColumnIndex))
+      AddHandler View.CellClick, Sub(sender, e) ToggleCheckBox(e.RowIndex, e.ColumnIndex)
+      AddHandler View.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Space AndAlso View.CurrentCell IsNot Nothing Then ToggleCheckBox(View.CurrentCell.RowIndex, View.CurrentCell.ColumnIndex)
+    End Sub
+
+    ''' <summary>A click (or Space) on an editable check box: ValidateEdit may refuse it, else the box toggles and AfterEdit follows.</summary>
+    Private Sub ToggleCheckBox(ByVal aRow As Integer, ByVal aCol As Integer)
+      If aCol < 0 OrElse Not TypeOf View.Columns(aCol) Is DataGridViewCheckBoxColumn OrElse Not CanEdit(aRow, aCol) Then Return
+      Dim args As New ValidateEditEventArgs(aRow, aCol)
+      RaiseEvent ValidateEdit(Me, args)
+      If args.Cancel Then Return
+      Item(aRow, aCol) = Not CBool(If(Item(aRow, aCol), False))
+      RaiseEvent AfterEdit(Me, New RowColEventArgs(aRow, aCol))
     End Sub
 
     Private Function CanEdit(ByVal aRow As Integer, ByVal aCol As Integer) As Boolean
@@ -213,8 +222,10 @@ Namespace C1.Win.C1FlexGrid
         For c As Integer = 0 To count - 1
           Dim spec As String = If(specs.ContainsKey(c), specs(c), "")
           Dim width As Match = Regex.Match(spec, "Width:(\d+)")
-          Dim gridColumn As New DataGridViewTextBoxColumn With {.Width = If(width.Success, CInt(width.Groups(1).Value), 100), _
-            .SortMode = DataGridViewColumnSortMode.NotSortable, .Tag = Regex.Match(spec, "Caption:""([^""]*)""").Groups(1).Value}
+          Dim gridColumn As DataGridViewColumn = If(spec.Contains("DataType:System.Boolean"), New DataGridViewCheckBoxColumn With {.ReadOnly = True}, New DataGridViewTextBoxColumn)
+          gridColumn.Width = If(width.Success, CInt(width.Groups(1).Value), 100)
+          gridColumn.SortMode = DataGridViewColumnSortMode.NotSortable
+          gridColumn.Tag = Regex.Match(spec, "Caption:""([^""]*)""").Groups(1).Value
           gridColumn.ValueType = If(spec.Contains("DataType:System.Boolean"), GetType(Boolean), GetType(Object))
           View.Columns.Add(gridColumn)
           m_Editable.Add(Not spec.Contains("AllowEditing:False"))
@@ -231,6 +242,7 @@ Namespace C1.Win.C1FlexGrid
       Next
       For r As Integer = 0 To Math.Min(FixedRows, View.RowCount) - 1
         For c As Integer = 0 To View.ColumnCount - 1
+          If TypeOf View.Rows(r).Cells(c) Is DataGridViewCheckBoxCell Then View.Rows(r).Cells(c) = New DataGridViewTextBoxCell
           View.Rows(r).Cells(c).Style.BackColor = SystemColors.Control
           If View.Rows(r).Cells(c).Value Is Nothing Then View.Rows(r).Cells(c).Value = View.Columns(c).Tag
         Next

@@ -11,7 +11,7 @@ Namespace MIDETRA.DTM.GUI.[Interface]
 
     Private ReadOnly m_Colleagues As New List(Of CGUILessColleague)
     Protected ReadOnly StatusLine As New Label With {.Dock = DockStyle.Bottom, .Height = 36, .Name = "StatusLine"}
-    Protected DataServer As IGUIDataServer
+    Public Property DataServer() As IGUIDataServer
 
     Public Sub New()
       Controls.Add(StatusLine)

@@ -161,7 +161,10 @@ Namespace JALDETO.GUI
         Else
           Dim value As String = Nothing
           code = device.Read(arg.CommunicationItem, value)
-          If code = Global.Device.CPADevice.RESPONSE_OK Then arg.Value = value
+          If code = Global.Device.CPADevice.RESPONSE_OK Then
+            arg.Value = value
+            arg.DataSource = TDataSource.e_DeviceFromIO
+          End If
         End If
         If code <> Global.Device.CPADevice.RESPONSE_OK Then
           failed = New CCommunicationItemEventArgs(arg.CommunicationItem, code)

@@ -46,7 +46,7 @@ Namespace MIDETRA.DTM.PrivateFunctions
     ReadOnly Property DefaultValue() As String
     ReadOnly Property Unit() As String
     ReadOnly Property CommunicationItem() As String
-    ReadOnly Property DataSource() As TDataSource
+    Property DataSource() As TDataSource
     Property TreeItemFlags() As TTreeItemFlags
   End Interface
 

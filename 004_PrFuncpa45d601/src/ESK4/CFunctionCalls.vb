@@ -163,7 +163,7 @@ Public Class CFunctionCalls
 
     Dim LowerTableLookupColumnStr As String = a_args(4).Value
     Dim defaultLowerUnitID As Long = a_args(5).Value
-    Dim secondLowerUnitID As Long = a_args(6).Value
+    Dim secondLowerUnitID As Long = a_args(5).Value
 
     Dim upperTableLookupTable As Hashtable = GetKeyValueList(UpperValueTableName, "Value", UpTableLookupColumn, a_env)
 
