@@ -59,6 +59,8 @@ Public Class DtmTests
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
       Assert.True(control.Locked)
       Assert.Equal(DataSourceStates.OfflineFdtInstanceForeignLocked, control.DataSourceState)
+      ' A locked GUI takes no edits.
+      Assert.False(Host.Find(Of TextBox)(control.FunctionControl, "tbx_ServicePassword").Enabled)
     End Using
   End Sub
 

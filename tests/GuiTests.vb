@@ -127,6 +127,7 @@ Public Class GuiTests
       host.Dtm.SetForeignLock(False)
       Assert.Equal({"The data set is free again. Lock it for this window?"}, host.Messages)
       Assert.False(control.Locked)
+      Assert.True(Host.Find(Of TextBox)(control.FunctionControl, "tbx_ServicePassword").Enabled)
     End Using
   End Sub
 
@@ -150,6 +151,12 @@ Public Class GuiTests
       Host.Pump()
       Assert.False(control.Enabled)
       Assert.Equal(1, updates)
+      ' Properties updates raised on the GUI's own thread are queued and merged as well.
+      gui.GUIEvent(IGUIObserver.GuiManEventType.PropertiesUpdateRequested)
+      gui.GUIEvent(IGUIObserver.GuiManEventType.PropertiesUpdateRequested)
+      Assert.Equal(1, updates)
+      Host.Pump()
+      Assert.Equal(2, updates)
     End Using
   End Sub
 

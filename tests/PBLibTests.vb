@@ -24,6 +24,10 @@ Public Class PBLibTests
       action.SelectedIndex = 1
       Host.Click(panel, "btn_Execute")
       Assert.Equal({"1", "250"}, {host.DeviceValue("TOT_SET_TOT"), host.DeviceValue("TOT_PRESET_TOT")})
+      ' Offline the frame brings the panel up to date: no more resets.
+      host.Dtm.Disconnect()
+      Host.Pump()
+      Assert.False(Host.Find(Of Button)(panel, "btn_Execute").Enabled)
     End Using
   End Sub
 

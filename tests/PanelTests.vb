@@ -5,16 +5,21 @@ Imports JALDETO.GUI.Controls
 ''' <summary>Jobs J10-J23: the private panels of part 004, opened from the data model with the device online.</summary>
 Public Class PanelTests
   <Fact>
-  Public Sub J10_ServicePasswordUnlocksTheServiceMode()
-    Using host As New Host()
+  Public Sub J10_ServicePasswordSetsTheAccessLevelOfTheServicePanels()
+    Using host As New Host(True)
+      Dim write As Button = Host.Find(Of Button)(host.Open("Simulation_TB").FunctionControl, "btnWrite")
+      Assert.False(write.Enabled)
       Dim panel As Control = host.Open("DTMPassword").FunctionControl
-      Host.Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "wrong"
-      Host.Click(panel, "btn_ApplyPasswd")
-      Assert.Equal("0", host.Dtm.Items("ACCESS_LEVEL").Value)
       Host.Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "cdf"
       Host.Click(panel, "btn_ApplyPasswd")
+      Host.Pump(Function() write.Enabled)
       Assert.Equal("1", host.Dtm.Items("ACCESS_LEVEL").Value)
-      Assert.Equal({"The service password is not valid.", "The service functions are available now."}, host.Messages)
+      Assert.True(write.Enabled)
+      Host.Find(Of TextBox)(panel, "tbx_ServicePassword").Text = "wrong"
+      Host.Click(panel, "btn_ApplyPasswd")
+      Host.Pump(Function() Not write.Enabled)
+      Assert.False(write.Enabled)
+      Assert.Equal({"The service functions are available now.", "The service password is not valid."}, host.Messages)
     End Using
   End Sub
 
@@ -54,6 +59,9 @@ Public Class PanelTests
       Dim selector As String = Nothing
       host.Dtm.Device.Read("IM_SELECTOR", selector)
       Assert.Equal(CStr(&H8000000 + 65000), selector)
+      ' Offline, a window opened later shows that the values came from the device.
+      host.Dtm.Disconnect()
+      Assert.Equal(CParameterControl.e_DataState.dsIsDeviceData, Host.Find(Of CParameterControl)(host.Open("IdentAndMaintenance").FunctionControl, "prm_IM0_OrderID").DataState)
     End Using
   End Sub
 End Class

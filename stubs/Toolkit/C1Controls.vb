@@ -95,9 +95,15 @@ Namespace C1.Win.C1FlexGrid
         m_Grid.ApplyFixed()
       End Set
     End Property
+    ''' <summary>The height of every row, those there already included; at least what the text of the first
+    ''' row needs here (font height, borders and insets), else the DataGridView leaves that row blank.</summary>
     Public WriteOnly Property DefaultSize() As Integer
       Set(ByVal aValue As Integer)
-        m_Grid.View.RowTemplate.Height = aValue
+        Dim height As Integer = Math.Max(aValue, If(m_Grid.View.DefaultCellStyle.Font, m_Grid.View.Font).Height + 6)
+        m_Grid.View.RowTemplate.Height = height
+        For Each row As DataGridViewRow In m_Grid.View.Rows
+          row.Height = height
+        Next
       End Set
     End Property
     ''' <summary>Only limits the resizing of rows, which this grid does not offer.</summary>
