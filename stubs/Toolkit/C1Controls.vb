@@ -228,11 +228,12 @@ Namespace C1.Win.C1FlexGrid
         For c As Integer = 0 To count - 1
           Dim spec As String = If(specs.ContainsKey(c), specs(c), "")
           Dim width As Match = Regex.Match(spec, "Width:(\d+)")
-          Dim gridColumn As DataGridViewColumn = If(spec.Contains("DataType:System.Boolean"), New DataGridViewCheckBoxColumn With {.ReadOnly = True}, New DataGridViewTextBoxColumn)
+          Dim isBoolean As Boolean = spec.Contains("DataType:System.Boolean")
+          Dim gridColumn As DataGridViewColumn = If(isBoolean, New DataGridViewCheckBoxColumn With {.ReadOnly = True}, New DataGridViewTextBoxColumn)
           gridColumn.Width = If(width.Success, CInt(width.Groups(1).Value), 100)
           gridColumn.SortMode = DataGridViewColumnSortMode.NotSortable
           gridColumn.Tag = Regex.Match(spec, "Caption:""([^""]*)""").Groups(1).Value
-          gridColumn.ValueType = If(spec.Contains("DataType:System.Boolean"), GetType(Boolean), GetType(Object))
+          gridColumn.ValueType = If(isBoolean, GetType(Boolean), GetType(Object))
           View.Columns.Add(gridColumn)
           m_Editable.Add(Not spec.Contains("AllowEditing:False"))
         Next
