@@ -74,7 +74,7 @@ Public Class DiagnosisTests
       Dim panel As Control = host.Open("DiagnosisHistory").FunctionControl
       Host.Click(panel, "btnUpdate")
       Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_Std")
-      Assert.Equal({"Hardware failure electronics=True=", "Maintenance required=True=", "Cold start=True="}, Rows(grid).Take(3))
+      Assert.Equal({"Hardware failure electronics=True=False", "Maintenance required=True=False", "Cold start=True=False"}, Rows(grid).Take(3))
       Host.Click(panel, "btnResetAllFlags")
       Assert.Equal("00000000", host.DeviceValue("DIAG_HISTORY"))
       Assert.StartsWith("Hardware failure electronics=False", Rows(grid)(0))

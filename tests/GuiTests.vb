@@ -23,6 +23,19 @@ Public Class GuiTests
   End Sub
 
   <Fact>
+  Public Sub J6_DiscardAsksAndNoRestoresButKeepsTheWindow()
+    Using host As New Host()
+      Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
+      host.Answers.Enqueue(DialogResult.No)
+      Host.Click(control, "btnDiscard")
+      Assert.Equal({"Apply the changed values to the data set?"}, host.Messages)
+      Assert.Equal("0", host.Dtm.Items("ACCESS_LEVEL").Value)
+      Assert.Empty(host.Closed)
+    End Using
+  End Sub
+
+  <Fact>
   Public Sub J6_CancelledPromptKeepsTheWindowAndTheValues()
     Using host As New Host()
       Dim control As CJaldetoActiveXInterface = host.Open("DTMPassword")

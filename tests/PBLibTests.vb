@@ -24,6 +24,8 @@ Public Class PBLibTests
       action.SelectedIndex = 1
       Host.Click(panel, "btn_Execute")
       Assert.Equal({"1", "250"}, {host.DeviceValue("TOT_SET_TOT"), host.DeviceValue("TOT_PRESET_TOT")})
+      ' A panel built again from the same arguments starts on the action last carried out.
+      Assert.Equal(1, Host.Find(Of ComboBox)(OpenResetTotalizer(host), "cbx_Function").SelectedIndex)
       ' Offline the frame brings the panel up to date: no more resets.
       host.Dtm.Disconnect()
       Host.Pump()

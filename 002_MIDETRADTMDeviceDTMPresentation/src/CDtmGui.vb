@@ -825,8 +825,8 @@ Public Class CDtmGui
 
     Select Case aActionAreaButton
       ' Close is requested only when the apply request returns True, so a cancelled prompt keeps
-      ' the window open. Plain Apply never closes.
-      Case ActionAreaButton.discard, ActionAreaButton.closeDiscard, ActionAreaButton.closeApply
+      ' the window open. Plain Apply and plain Discard never close.
+      Case ActionAreaButton.closeDiscard, ActionAreaButton.closeApply
         'From FDT Specification 1.2:
         'The actual DTM transfers the displayed parameter values to the device by the use 
         'of one of both buttons "Apply" or "Close / Apply" (will close the DTM Config View). 
@@ -839,7 +839,7 @@ Public Class CDtmGui
           Me.CloseRequest(True)
         End If
 
-      Case ActionAreaButton.apply
+      Case ActionAreaButton.apply, ActionAreaButton.discard
         Me.ApplyToDataSourceRequest(aActionAreaButton)
     End Select
 

@@ -49,9 +49,9 @@ Public Class CCtrlResetTot
 
 
     ''' <summary>
-    ''' The args array needs at least three entries. Entry 0 gives the function label, entry 1 names
-    ''' the data table and gives the first selection, and entry 2 gives the preset name, value and
-    ''' unit.
+    ''' The args array needs at least three entries. Entry 0 gives the function label and the first
+    ''' selection (Execute stores the selection there), entry 1 names the data table, and entry 2
+    ''' gives the preset name, value and unit.
     ''' </summary>
     Public Sub New(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment)
         MyBase.New()
@@ -75,7 +75,7 @@ Public Class CCtrlResetTot
         lbl_Function.Text = a_args(0).Name
         ' CreateCbxValues reads m_env, so m_env must be set before this call.
         CreateCbxValues(a_args(1))
-        cbx_Function.SelectedIndex = a_args(1).IntValue
+        cbx_Function.SelectedIndex = a_args(0).IntValue
 
         lbl_PresetVal.Text = a_args(2).Name
         tbx_PresetVal.Text = a_args(2).Value

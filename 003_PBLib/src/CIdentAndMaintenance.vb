@@ -634,9 +634,10 @@ Public Class CIdentAndMaintenance
     ''' </SUMMARY>
     ''' <param name="a_args"></param>
     Private Sub OperationWithDevice_Error(ByVal a_args As ICommunicationItemEventArgs) Handles MyBase.CommTransactionsFinishedWithError
-        Me.btnUpdate.Enabled = True
-        ' An error that arrives with no sequence running only re-enables the button. The
-        ' connection is closed only when this panel opened it for a sequence.
+        Me.btnUpdate.Enabled = FunctionArguments(C_IM_Selector).CommunicationItem <> ""
+        ' The button follows the same selector rule as at init. An error that arrives with no
+        ' sequence running does nothing else. The connection is closed only when this panel
+        ' opened it for a sequence.
         If m_State <> eStates.NoAction Then
             CloseConnection()
             m_State = eStates.NoAction

@@ -137,7 +137,8 @@ Imports DtmLib
                 SetVListToCombobox(cbxAI_OUT_Status, m_Status)
                 SetVListToCombobox(cbxAI_ActualMode, m_FB_Mode)
                 SetVListToCombobox(cbxFailSafeMode, m_AI_FailSafeMode)
-                SetVListToCombobox(cbxAI_TargetMode, m_FB_Mode)
+                ' The argument's mode is selected, so the change handler keeps it.
+                SetVListToCombobox(cbxAI_TargetMode, m_FB_Mode, FunctionArguments(SimData.TargetMode).IntValue)
             End With
 
         Catch ex As Exception
@@ -173,7 +174,7 @@ Imports DtmLib
         Dim l_idx As Integer
         ' Each table row holds a code and a caption, so Length \ 2 is the row count, e.g. 4 rows
         ' give Length 8 and indexes 0 to 3. A code missing from the table leaves its caption
-        ' Nothing.
+        ' Nothing, and the comboboxes show the code instead.
         For l_idx = 0 To l_FB_Mode.Length \ 2 - 1
             If m_FB_Mode(0, 0) = l_FB_Mode(l_idx, 0) Then
                 m_FB_Mode(0, 1) = l_FB_Mode(l_idx, 1)
@@ -212,7 +213,8 @@ Imports DtmLib
 
         a_cbx.Items.Clear()
         For l_idx = 0 To l_MaxIdx - 1
-            l_caption = a_arr(l_idx, 1)
+            ' A mode code missing from the table has no caption and shows as its code.
+            l_caption = If(a_arr(l_idx, 1), a_arr(l_idx, 0))
             If l_caption.StartsWith("$") Then l_caption = Translator.GetEntry(l_caption.Remove(0, 1))
             a_cbx.Items.Add(l_caption)
             ' With the default a_Val of 0, a row whose code is 0 is reselected on every call;
@@ -391,7 +393,8 @@ Imports DtmLib
                 MessageBoxIcon.Error, _
                 MessageBoxDefaultButton.Button1)
                 ' Returns before SetButtonState, so nothing is written and the buttons stay
-                ' enabled.
+                ' enabled. No write means no read after it either.
+                m_ReadAfterWrite = False
                 Return
             End If
 
@@ -424,6 +427,7 @@ Imports DtmLib
                 MessageBoxButtons.OK, _
                 MessageBoxIcon.Error, _
                 MessageBoxDefaultButton.Button1)
+                m_ReadAfterWrite = False
                 Return
             End If
 

@@ -79,10 +79,10 @@ Partial Public Class CSimulation_TOT
                 SetVListToCombobox(cbxModeTot, m_TotalMode)
                 SetVListToCombobox(cbxFailTot, m_TOT_FailSafeMode)
 
-                ' The target-mode list is filled last. Selecting its first entry runs
+                ' The target-mode list is filled last. Selecting the argument's mode runs
                 ' cbxTOT_TargetMode_SelectedIndexChanged and UpdateGUI, which set SelectedIndex on
                 ' the other combo boxes, so those must already hold their items.
-                SetVListToCombobox(cbxTOT_TargetMode, m_FB_Mode)
+                SetVListToCombobox(cbxTOT_TargetMode, m_FB_Mode, FunctionArguments(C_TargetMode).IntValue)
 
             End With
         Catch ex As Exception
@@ -249,7 +249,8 @@ Partial Public Class CSimulation_TOT
         a_cbx.Items.Clear()
 
         For i As Integer = 0 To count - 1
-            Dim ss As String = a_arr(i, 1)
+            ' A mode code missing from the table has no caption and shows as its code.
+            Dim ss As String = If(a_arr(i, 1), a_arr(i, 0))
 
             ' A text starting with "$" is a dictionary key. The "$" is removed and the translated
             ' entry is shown.
@@ -491,6 +492,8 @@ Partial Public Class CSimulation_TOT
     End Sub
 
     Private Sub tbxInteger_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTimeDiff.Validating
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
 
         Dim tb As TextBox = CType(sender, TextBox)
         Dim s As String = tb.Text
@@ -543,6 +546,8 @@ Partial Public Class CSimulation_TOT
 
     Private Sub tbxHex_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         If m_ControlToTerminate Then Exit Sub
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
 
         Dim tb As TextBox = CType(sender, TextBox)
 
@@ -653,6 +658,8 @@ Partial Public Class CSimulation_TOT
 
     Private Sub tbxFloat_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSimValue.Validating, _
                      txtTOT_OUT_Val.Validating
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
 
         Dim tb As TextBox = CType(sender, TextBox)
 

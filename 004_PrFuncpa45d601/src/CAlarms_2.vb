@@ -288,12 +288,13 @@ Public Class CAlarms_2
 
     ''' <summary>
     ''' Only the checked transition acts. Unchecking is handled when the next completion event
-    ''' arrives.
+    ''' arrives. A read still pending (the start-up read, or one left after unchecking) goes on
+    ''' as the loop when it completes, so no second read is started beside it.
     ''' </summary>
     Private Sub cbxCyclicUpdate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxCyclicUpdate.CheckedChanged
         If (cbxCyclicUpdate.Checked) Then
             OpenConnection(TValidateType.VALIDATE_PARAMETER)
-            ReadAlarms()
+            If m_State = eStates.NoAction Then ReadAlarms()
         End If
     End Sub
 

@@ -113,7 +113,8 @@ Public Class CDetailedDiagnosis
                 Dim i As Integer
                 For i = 0 To m_Diag.Length - 1
                     m_Diag(i).BitName = Translator.GetEntry(m_Diag(i).DictionaryID)
-                    FG_Std.Item(i + 1, 0) = m_Diag(i).BitName
+                    ' Each name goes to its bit's current row.
+                    FG_Std.Item(m_Diag(i).TableRow, 0) = m_Diag(i).BitName
                 Next
             End With
 
@@ -189,15 +190,6 @@ Public Class CDetailedDiagnosis
 
         UpdateGUI()
 
-        ' This must follow UpdateGUI, because TableRow is 0 until the grid has been filled.
-        For Each ele As T_BitInfo In m_Diag
-            If IsDisabledBit(ele) Then
-                cellRange = FG_Std.GetCellRange(ele.TableRow, 2)
-                ' Filter cells of disabled bits get the gray style.
-                cellRange.Style = cellStyle
-            End If
-        Next
-
     End Sub
 
     ''' <summary>
@@ -229,6 +221,8 @@ Public Class CDetailedDiagnosis
             ' of a Long shift count, so 64 acts as 0 and 63 yields Long.MinValue. For example,
             ' value "5" gives &H20.
             a_Diag(i).BitStringPos = 1L << CInt(valList(i, 0))
+            ' Rows start in table order; each update moves the active bits to the top.
+            a_Diag(i).TableRow = i + 1
         Next
 
     End Sub
@@ -317,6 +311,14 @@ Public Class CDetailedDiagnosis
 
     Private Sub UpdateGUI()
         UpdateFlextGrid_1(FG_Std, m_Diag, FunctionArguments(C_DiagStdOrg).Value, FunctionArguments(C_DiagStdMaskM).Value)
+
+        ' This must follow UpdateFlextGrid_1, which moves the bits to their rows. Filter cells of
+        ' disabled bits get the gray style; the others are reset, as their rows may have held a
+        ' disabled bit before.
+        For Each ele As T_BitInfo In m_Diag
+            Dim cellRange As C1.Win.C1FlexGrid.CellRange = FG_Std.GetCellRange(ele.TableRow, 2)
+            cellRange.Style = If(IsDisabledBit(ele), FG_Std.Styles("Gray"), Nothing)
+        Next
     End Sub
 
     ''' <summary>

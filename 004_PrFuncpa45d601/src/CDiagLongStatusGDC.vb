@@ -230,7 +230,8 @@ Public Class CDiagLongStatusGDC
             ' The result is not checked; the read starts even when the connection was already
             ' open.
             OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.VALIDATE_ON_SET)
-            Read_LongStatus()
+            ' A read still pending goes on as the loop when it completes; no second read beside it.
+            If m_State = eStates.NoAction Then Read_LongStatus()
         End If
 
         UpdateGUI()

@@ -100,10 +100,11 @@ Partial Public Class CDiagnosis_2
 
                 ' Needs m_Diag to be filled already, so PrivateInit must call
                 ' InitDiagnosisFlexGrid before SetLanguage. BitName is kept because
-                ' UpdateFlextGrid_1 rewrites the names whenever it reorders rows.
+                ' UpdateFlextGrid_1 rewrites the names whenever it reorders rows. Each name goes
+                ' to its bit's current row.
                 For row As Integer = 0 To (m_Diag.Length - 1)
                     m_Diag(row).BitName = .GetEntry(m_Diag(row).DictionaryID)
-                    FG_Std.Item(row + 1, 0) = m_Diag(row).BitName
+                    FG_Std.Item(m_Diag(row).TableRow, 0) = m_Diag(row).BitName
                 Next
 
                 'Flex grid with extended diagnostics
@@ -113,7 +114,7 @@ Partial Public Class CDiagnosis_2
 
                 For row As Integer = 0 To (m_DiagExt.Length - 1)
                     m_DiagExt(row).BitName = .GetEntry(m_DiagExt(row).DictionaryID)
-                    FG_Ext.Item(row + 1, 0) = m_DiagExt(row).BitName
+                    FG_Ext.Item(m_DiagExt(row).TableRow, 0) = m_DiagExt(row).BitName
                 Next
             End With
         Catch ex As Exception
@@ -191,6 +192,8 @@ Partial Public Class CDiagnosis_2
             ' A table value of "3" gives the mask 8. In VB the shift count on a Long uses only its
             ' low 6 bits.
             a_Diag(row).BitStringPos = 1L << CInt(arr(row, 0))
+            ' Rows start in table order; each update moves the active bits to the top.
+            a_Diag(row).TableRow = row + 1
         Next
     End Sub
 
@@ -319,7 +322,8 @@ Partial Public Class CDiagnosis_2
             ' There is no timer. After this first read, each finished transaction starts the next
             ' one while the box stays checked.
             Call OpenConnection(TValidateType.PERIODIC_COMMUNICATION)
-            Call ReadDiagnosis()
+            ' A read still pending goes on as the loop when it completes; no second read beside it.
+            If m_State = eStates.NoAction Then Call ReadDiagnosis()
         End If
 
         UpdateGUI()

@@ -700,8 +700,9 @@ Public Class CIdentAndMaintenance
     End Sub
 
     Private Sub OperationWithDevice_Error(ByVal a_args As MIDETRA.DTM.PrivateFunctions.ICommunicationItemEventArgs) Handles MyBase.CommTransactionsFinishedWithError
-        ' The button is enabled on every error, even when no sequence was running.
-        btnUpdate.Enabled = True
+        ' On every error, even when no sequence was running, the button follows the selector rule
+        ' used at init.
+        btnUpdate.Enabled = (Me.FunctionArguments(C_IM_Selector).CommunicationItem <> "")
         ' Only a running sequence is reset and its connection closed; errors that arrive while in
         ' NoAction change nothing else.
         If m_State <> eStates.NoAction Then

@@ -98,10 +98,10 @@ Public Class CInternalDiagnosisHistory
             FG_Std.Item(0, 1) = translater.GetEntry("Diag_colValue")
 
             ' BitName is cached because the update pass rewrites the name column in its own row
-            ' order.
+            ' order. Each name goes to its bit's current row.
             For idx As Integer = 0 To m_Diag.Length - 1
                 m_Diag(idx).BitName = translater.GetEntry(m_Diag(idx).DictionaryID)
-                FG_Std.Item(idx + 1, 0) = m_Diag(idx).BitName
+                FG_Std.Item(m_Diag(idx).TableRow, 0) = m_Diag(idx).BitName
             Next
             translater = Nothing
 
@@ -167,6 +167,8 @@ Public Class CInternalDiagnosisHistory
             ' BitStringPos holds a mask, not a position: a value of 5 gives 32 (&H20). VB masks
             ' the Long shift count to 0..63, so a value of 64 would alias bit 0.
             a_Diag(idx).BitStringPos = (1L << CInt(arrValues(idx, 0)))
+            ' Rows start in table order; each update moves the active bits to the top.
+            a_Diag(idx).TableRow = idx + 1
         Next
 
     End Sub
@@ -183,6 +185,13 @@ Public Class CInternalDiagnosisHistory
             a_Bit.TableRow = 0
         Next
 
+        ' The reset marks in column 2 move with their bits and stay only on set flags, so a later
+        ' marked reset clears just the flags the user chose.
+        Dim marked(a_DiagInfo.Length - 1) As Boolean
+        For i As Integer = 0 To a_DiagInfo.Length - 1
+            marked(i) = CBool(a_FG.Item(a_DiagInfo(i).TableRow, 2))
+        Next
+
         ' Set flags are listed first and cleared ones after, each group in table order. TableRow
         ' records where each bit landed so the reset mask reads the right row.
         For i As Integer = 0 To a_DiagInfo.Length - 1
@@ -192,6 +201,7 @@ Public Class CInternalDiagnosisHistory
                 a_DiagInfo(i).TableRow = cnt
                 a_FG.Item(cnt, 0) = a_DiagInfo(i).BitName
                 a_FG.Item(cnt, 1) = BitIsSet
+                a_FG.Item(cnt, 2) = marked(i) AndAlso BitIsSet
                 cnt += 1
             End If
         Next
@@ -203,6 +213,7 @@ Public Class CInternalDiagnosisHistory
                 a_DiagInfo(i).TableRow = cnt
                 a_FG.Item(cnt, 0) = a_DiagInfo(i).BitName
                 a_FG.Item(cnt, 1) = BitIsSet
+                a_FG.Item(cnt, 2) = marked(i) AndAlso BitIsSet
                 cnt += 1
             End If
         Next

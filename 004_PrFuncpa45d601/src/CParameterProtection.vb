@@ -252,6 +252,8 @@ Public Class CParameterProtection
 
         prmWriteLocking.IntValue = FunctionArguments(C_WriteLocking).IntValue
         prmWriteLocking.DataState = JALDETO.GUI.Controls.CParameterControl.e_DataState.OK
+        ' The button offers the action for the value just loaded.
+        SetTextForButton_WriteLocking()
 
         Dim AccessRightValue As Integer = FunctionArguments(C_AccessRight).IntValue
 

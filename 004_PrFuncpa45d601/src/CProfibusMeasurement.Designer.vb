@@ -143,7 +143,7 @@ Partial Class CProfibusMeasurement
         'cpHighRange
         '
         Me.cpHighRange.Caption = "Upper Range Value (Electronic Temperature)"
-        Me.cpHighRange.ControlType = JALDETO.GUI.Controls.CParameterControl.e_ParamType.p_Integer
+        Me.cpHighRange.ControlType = JALDETO.GUI.Controls.CParameterControl.e_ParamType.p_Double
         Me.cpHighRange.Conversion = 1
         Me.cpHighRange.Edit = ""
         Me.cpHighRange.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))

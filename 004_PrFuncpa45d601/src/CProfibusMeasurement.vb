@@ -227,7 +227,8 @@ Public Class CProfibusMeasurement
     Private Sub cbxCyclicUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxCyclicUpdate.CheckedChanged
         If cbxCyclicUpdate.Checked Then
             OpenConnection(TValidateType.vtOpenCommunicationBySelectAddress)
-            ReadMeasurement()
+            ' A read still pending goes on as the loop when it completes; no second read beside it.
+            If m_State = eStates.NoAction Then ReadMeasurement()
         End If
         UpdateGUI()
     End Sub

@@ -143,7 +143,8 @@ Public Class CSimulation_AI
                 SetVListToCombobox(Me.cbxAI_OUT_Status, m_Status)
                 SetVListToCombobox(Me.cbxAI_ActualMode, m_FB_Mode)
                 SetVListToCombobox(Me.cbxFailSafeMode, m_AI_FailSafeMode)
-                SetVListToCombobox(Me.cbxAI_TargetMode, m_FB_Mode)
+                ' The argument's mode is selected, so the change handler keeps it.
+                SetVListToCombobox(Me.cbxAI_TargetMode, m_FB_Mode, Me.FunctionArguments(SimData.TargetMode).IntValue)
             End With
 
         Catch ex As Exception
@@ -235,7 +236,8 @@ Public Class CSimulation_AI
 
         For index As Integer = 0 To line - 1
 
-            newText = a_arr(index, 1)
+            ' A mode code missing from the table has no caption and shows as its code.
+            newText = If(a_arr(index, 1), a_arr(index, 0))
             ' A leading "$" marks the rest of the text as a translator key.
             If (newText.StartsWith("$")) Then 'new concept: all entries needs to be translated as default!
                 newText = Translator.GetEntry(newText.Remove(0, 1))
@@ -446,10 +448,11 @@ Public Class CSimulation_AI
         If IsBlockMode_AUTO() Then
             'Check if numeric in the value textbox
             If (IsNumeric(txtSimVal.Text) = False) Then
-                ' A value that is not numeric cancels the whole write, target mode included. The
-                ' buttons keep their state.
+                ' A value that is not numeric cancels the whole write, target mode included, and
+                ' the read after it. The buttons keep their state.
                 CUtils.FrameMessage(Me.AppEnvironment, "$msg_IncorrectSimValue", "$cpt_InputError", MessageBoxButtons.OK, MessageBoxIcon.Error, _
                                         MessageBoxDefaultButton.Button1)
+                m_ReadAfterWrite = False
                 Return
             End If
 
@@ -474,6 +477,7 @@ Public Class CSimulation_AI
             If (IsNumeric(txtAI_OUT_Val.Text) = False) Then
                 CUtils.FrameMessage(Me.AppEnvironment, "$msg_IncorrectSimValue", "$cpt_InputError", MessageBoxButtons.OK, MessageBoxIcon.Error, _
                                         MessageBoxDefaultButton.Button1)
+                m_ReadAfterWrite = False
                 Return
             End If
 

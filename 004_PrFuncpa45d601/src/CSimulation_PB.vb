@@ -480,6 +480,8 @@ Partial Public Class CSimulation_PB
         ' Close sets this flag before disposing, so losing focus while the page closes shows no
         ' message boxes.
         If m_ControlToTerminate Then Exit Sub
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
         Dim LenToGrow As Integer
         Dim MaxNumber As Long
         Dim tbx As System.Windows.Forms.TextBox = sender

@@ -284,6 +284,8 @@ Public Class CSimulation_TB
     ''' fields.
     ''' </summary>
     Private Sub tbxInteger_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles tbxTS_GDC.Validating, tbxTS_Seconds.Validating, tbxTS_Fraction.Validating
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
         Dim sSource As TextBox = CType(sender, TextBox)
         Dim strValue As String = sSource.Text
         Try
@@ -326,6 +328,8 @@ Public Class CSimulation_TB
         If (m_ControlToTerminate) Then
             Return
         End If
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
         Dim sSource As TextBox = CType(sender, TextBox)
         Dim strValue As String
         Dim l_NumOfbytes As Integer
@@ -413,6 +417,8 @@ Public Class CSimulation_TB
     End Sub
 
     Private Sub tbxFloat_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles tbxSimValue.Validating
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
         Dim sSource As TextBox = CType(sender, TextBox)
         Dim strValue As String = sSource.Text
         Dim l_bChanged As Boolean = False

@@ -141,9 +141,10 @@ Public Class CSimulation_TOT
                 SetVListToCombobox(Me.cbxTotFunction, m_TotalFunction, 0)
                 SetVListToCombobox(Me.cbxModeTot, m_TotalMode, 0)
                 SetVListToCombobox(Me.cbxFailTot, m_TOT_FailSafeMode, 0)
-                ' The target-mode combo is filled last. Its change handler runs UpdateGUI, which
-                ' sets the selection of every other combo and needs their lists filled first.
-                SetVListToCombobox(Me.cbxTOT_TargetMode, m_FB_Mode, 0)
+                ' The target-mode combo is filled last, on the argument's mode. Its change handler
+                ' stores that mode and runs UpdateGUI, which sets the selection of every other
+                ' combo and needs their lists filled first.
+                SetVListToCombobox(Me.cbxTOT_TargetMode, m_FB_Mode, FunctionArguments(C_TargetMode).IntValue)
 
             End With
         Catch ex As Exception
@@ -218,7 +219,8 @@ Public Class CSimulation_TOT
         Dim TxtForList As String
         a_cbx.Items.Clear()
         For n As Integer = 0 To NumLsts - 1
-            TxtForList = CType(a_arr(n, 1), String)
+            ' A mode code missing from the table has no caption and shows as its code.
+            TxtForList = CType(If(a_arr(n, 1), a_arr(n, 0)), String)
             If TxtForList.StartsWith("$") Then TxtForList = Translator.GetEntry(TxtForList.Remove(0, 1))
             a_cbx.Items.Add(TxtForList)
             ' A code that is not numeric makes CType throw here.
@@ -504,6 +506,8 @@ Public Class CSimulation_TOT
 #Region "Validation"
 
     Private Sub tbxInteger_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTimeDiff.Validating
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
         Dim a_tbx As TextBox = CType(sender, TextBox)
 
         Dim _StartText As String = a_tbx.Text
@@ -556,6 +560,8 @@ Public Class CSimulation_TOT
         If m_ControlToTerminate Then
             Exit Sub
         End If
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
 
         Dim a_tbx As TextBox = CType(sender, TextBox)
 
@@ -664,6 +670,8 @@ Public Class CSimulation_TOT
         End If
     End Sub
     Private Sub tbxFloat_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTOT_OUT_Val.Validating, txtSimValue.Validating
+        ' A retry of this box ends with this validation, so the next box's Enter saves its own text.
+        m_ReenterState = False
         Dim a_tbx As TextBox = CType(sender, TextBox)
         Dim _StartText As String = a_tbx.Text
         Dim f As Single

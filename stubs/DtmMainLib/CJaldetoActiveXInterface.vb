@@ -23,6 +23,7 @@ Namespace DtmMainLib.GUI
       AddButton("Cancel", Sub() ActionArea(ActionAreaButton.closeDiscard))
       AddButton("OK", Sub() ActionArea(ActionAreaButton.closeApply))
       AddButton("Apply", Sub() ActionArea(ActionAreaButton.apply))
+      AddButton("Discard", Sub() ActionArea(ActionAreaButton.discard))
       AddButton("About", Sub() m_Dtm.AboutDialog())
     End Sub
 

@@ -28,18 +28,27 @@ Namespace C1.Win.C1FlexGrid
   End Class
 
   Public Class CellStyleCollection
-    ''' <summary>A new style, copied from the one given (if any); the name only labels it.</summary>
+    Private ReadOnly m_Styles As New Dictionary(Of String, CellStyle)
+
+    ''' <summary>A new style under the name, copied from the one given (if any).</summary>
     Public Function Add(ByVal aName As String, ByVal aBasedOn As CellStyle) As CellStyle
       Dim style As New CellStyle
       If aBasedOn IsNot Nothing Then
         style.TextAlign = aBasedOn.TextAlign
         style.BackColor = aBasedOn.BackColor
       End If
+      m_Styles(aName) = style
       Return style
     End Function
+
+    Default Public ReadOnly Property Item(ByVal aName As String) As CellStyle
+      Get
+        Return m_Styles(aName)
+      End Get
+    End Property
   End Class
 
-  ''' <summary>A block of cells; setting Style applies it to each of them.</summary>
+  ''' <summary>A block of cells; setting Style applies it to each of them, Nothing gives them the grid's default.</summary>
   Public Structure CellRange
     Friend Grid As C1FlexGrid
     Friend R1, C1, R2, C2 As Integer
@@ -289,6 +298,7 @@ Namespace C1.Win.C1FlexGrid
       m_CellStyles(New Point(aCol, aRow)) = aStyle
       If aRow >= View.RowCount OrElse aCol >= View.ColumnCount Then Return
       Dim cell As DataGridViewCellStyle = View.Rows(aRow).Cells(aCol).Style
+      If aStyle Is Nothing Then aStyle = New CellStyle
       cell.BackColor = aStyle.BackColor
       cell.Alignment = If(aStyle.TextAlign = TextAlignEnum.CenterCenter, DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.MiddleLeft)
     End Sub

@@ -78,7 +78,8 @@ Friend Class CUtils
         For i As Integer = 0 To Table.getRowCount - 1
           valueListStr &= Table.getItem(a_Name1, i) & ":" & Table.getItem(a_Name2, i) & ";"
         Next
-        valueListStr = valueListStr.Remove(valueListStr.Length - 1, 1)
+        ' A table without rows gives the empty list.
+        If valueListStr.Length > 0 Then valueListStr = valueListStr.Remove(valueListStr.Length - 1, 1)
       End If
       Return valueListStr
     Catch ex As System.Exception
