@@ -23,6 +23,9 @@ Public Class DiagnosisTests
       Host.Pump()
       Assert.Equal({"Hardware failure electronics=True", "Maintenance required=True", "Hardware failure mechanics=False"}, Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Std")).Take(3))
       Assert.Equal("Empty pipe=True", Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Ext"))(0))
+      ' Another language writes each name to its bit's row.
+      host.Dtm.SetLanguage(1031)
+      Assert.Equal({"Hardware failure electronics=True", "Maintenance required=True", "Hardware failure mechanics=False"}, Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Std")).Take(3))
       host.Dtm.Device.Write("DIAG_EXT", "000000000000")
       Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate").Checked = True
       Host.Pump(Function() Rows(Host.Find(Of C1FlexGrid)(panel, "FG_Ext"))(0).EndsWith("False"))
@@ -42,6 +45,10 @@ Public Class DiagnosisTests
       ' Active bits come first: bit 47, the one whose filter may be changed, is in row 3.
       Assert.Equal("Extended diagnosis available=True=True", Rows(grid)(2))
       Assert.Equal("Cold start=False=True", Rows(grid)(5))
+      ' Only the filter of bit 47 is not gray, wherever the read moved it.
+      Assert.Equal({3}, Enumerable.Range(1, 7).Where(Function(r) grid.GetCellStyle(r, 2) Is Nothing))
+      host.Dtm.SetLanguage(1031)
+      Assert.Equal("Extended diagnosis available=True=True", Rows(grid)(2))
       Click(grid, 6, 2)
       Assert.Equal("True", Convert.ToString(grid(6, 2)))
       Click(grid, 3, 2)
@@ -82,6 +89,22 @@ Public Class DiagnosisTests
   End Sub
 
   <Fact>
+  Public Sub J21_NamesAndMarksFollowTheirBits()
+    Using host As New Host(True)
+      host.Dtm.Items("ACCESS_LEVEL").Value = "1"
+      Dim panel As Control = host.Open("DiagnosisHistory").FunctionControl
+      Host.Click(panel, "btnUpdate")
+      Dim grid As C1FlexGrid = Host.Find(Of C1FlexGrid)(panel, "FG_Std")
+      host.Dtm.SetLanguage(1031)
+      Assert.Equal({"Hardware failure electronics=True=False", "Maintenance required=True=False", "Cold start=True=False"}, Rows(grid).Take(3))
+      Click(grid, 3, 2)
+      host.Dtm.Device.Write("DIAG_HISTORY", "01100000")
+      Host.Click(panel, "btnUpdate")
+      Assert.Equal({"Hardware failure electronics=True=False", "Cold start=True=True", "Hardware failure mechanics=False=False"}, Rows(grid).Take(3))
+    End Using
+  End Sub
+
+  <Fact>
   Public Sub J21_MarkingNeedsTheServiceAccessLevel()
     Using host As New Host(True)
       Dim panel As Control = host.Open("DiagnosisHistory").FunctionControl
@@ -118,6 +141,16 @@ Public Class DiagnosisTests
       Assert.Equal("Upper limit warning=False=36", Rows(grid)(1))
       Assert.Equal("Limit [m3/h]", Convert.ToString(grid(0, 2)))
       Assert.Contains("Flow", Host.Find(Of Label)(panel, "lblHeader").Text)
+      ' Checked again while a read is pending: that read goes on as the loop, no second one starts.
+      Dim completions As Integer = 0
+      AddHandler CType(panel, JALDETO.GUI.CJaldetoAuxPrivateGUIComm).CommTransactionsFinished, Sub() completions += 1
+      Dim cyclic As CheckBox = Host.Find(Of CheckBox)(panel, "cbxCyclicUpdate")
+      cyclic.Checked = True
+      cyclic.Checked = False
+      cyclic.Checked = True
+      cyclic.Checked = False
+      Host.Pump()
+      Assert.Equal(1, completions)
     End Using
   End Sub
 End Class

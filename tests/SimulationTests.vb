@@ -44,7 +44,10 @@ Public Class SimulationTests
   <Fact>
   Public Sub J15_TotalizerReadsWritesAndChecksEntries()
     Using host As New Host(True)
+      host.Dtm.Items("TOT_TARGET_MODE").Value = "16"
       Dim panel As Control = host.Open("Simulation_TOT").FunctionControl
+      ' The panel opens on the target mode the data set holds and keeps it.
+      Assert.Equal({"16", "Manual"}, {host.Dtm.Items("TOT_TARGET_MODE").Value, Host.Find(Of ComboBox)(panel, "cbxTOT_TargetMode").Text})
       Host.Click(panel, "btnRead")
       Assert.Equal("1250.5", Host.Find(Of TextBox)(panel, "txtTOT_OUT_Val").Text)
       Assert.Equal("9000", Host.Find(Of TextBox)(panel, "txtHiHiVal").Text)
