@@ -133,7 +133,6 @@ Partial Class CInternalDiagnosisHistory
         Me.CJaldetoButton1.Text = "Update"
         Me.CJaldetoButton1.TranslatorKey = Nothing
         Me.CJaldetoButton1.UseVisualStyleBackColor = False
-        Me.CJaldetoButton1.Visible = False
         '
         'btnResetAllFlags
         '
