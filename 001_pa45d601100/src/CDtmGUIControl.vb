@@ -2,12 +2,8 @@ Imports System.Runtime.InteropServices
 Imports MIDETRA.DTM.FDT.Runtime
 Imports DtmMainLib.GUI
 
-''' <summary>
-''' The three GUIDs here must stay identical to ClassId, InterfaceId and EventsId below, because COM
-''' clients bind to these values.
-''' </summary>
-<ComClass("0D5247E5-A3EE-4b30-A083-B547B3EE3259", "05290D32-23CB-4ed8-9AD8-9FFADEA0BD0E", "88FEAE4F-EB46-4c38-A029-7BC401F24165")> _
-<ProgId("pa45d601_1_00.CDtmGUIControl")> _
+<ComClass(CDtmGUIControl.ClassId, CDtmGUIControl.InterfaceId, CDtmGUIControl.EventsId)> _
+<ProgId(CDtmGUIControl.ProgIdId)> _
 Public Class CDtmGUIControl
     Inherits CJaldetoActiveXInterface
 

@@ -1,11 +1,8 @@
 Imports System.Runtime.InteropServices
 Imports DtmMainLib.DtmMain
 
-''' <summary>
-''' These GUIDs must match the constants below.
-''' </summary>
-<ComClass("0E6FD2FA-0E37-4dc4-A466-1E43093FE51F", "225C5E61-E998-4bcc-A321-EAC332FAEB59", "96C258D6-7A10-4a9f-ABB5-A9D66DDA1DD9")> _
-<ProgId("pa45d601_1_00.CDtmMain")> _
+<ComClass(CDtmMain.ClassId, CDtmMain.InterfaceId, CDtmMain.EventsId)> _
+<ProgId(CDtmMain.ProgIdId)> _
 Public Class CDtmMain
     Inherits CDtmMainPrototypeProfibus
 
