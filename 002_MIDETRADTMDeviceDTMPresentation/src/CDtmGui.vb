@@ -51,7 +51,6 @@ Public Class CDtmGui
     m_Mirror = aDataServer.Mirror
     m_DataState = aDataServer.DataState
 
-    Dim guiControl As IGUIControl = actX
     m_GuiControlState = New CDtmGuiState(actX)
     m_DtmGuiEvents = New CDtmGuiEvents
     m_AsyncCallQueue = New CDelegateAsyncCallQueue(actX.SynchronizeInvoke)
@@ -144,13 +143,13 @@ Public Class CDtmGui
   ''' propagating to the event loop.
   ''' </summary>
   Private Function GetDeviceDiagnosisState() As DeviceDiagnosisStates
-    Dim deviceDaignosisState As DeviceDiagnosisStates = DeviceDiagnosisStates.NotAvailable
+    Dim deviceDiagnosisState As DeviceDiagnosisStates = DeviceDiagnosisStates.NotAvailable
     Try
-      deviceDaignosisState = ToGUIDeviceState(m_DataServer.DeviceState)
+      deviceDiagnosisState = ToGUIDeviceState(m_DataServer.DeviceState)
     Catch
       m_Mirror.Environment.LogErrorMessage("Error setting device diagnosis")
     End Try
-    Return deviceDaignosisState
+    Return deviceDiagnosisState
   End Function
 
   Private Function IsDeviceDataSource() As Boolean
@@ -877,7 +876,7 @@ Public Class CDtmGui
     Dim dataSet As ParameterState = guiControl.GetGUIDataSetState
     ' ParameterState is a flag set. The data set counts as valid when the Valid bit is set,
     ' regardless of other bits.
-    Dim validSet As Boolean = (CInt(dataSet) And CInt(ParameterState.Valid)) > 0
+    Dim validSet As Boolean = (dataSet And ParameterState.Valid) > 0
     Dim rgi As IGUINavigationNode = Me.m_Mirror.GetRootGroupOfFunction(guiControl.FunctionId)
     Dim modified As Boolean = rgi.IsModified
 
