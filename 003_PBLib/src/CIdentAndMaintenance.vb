@@ -36,7 +36,7 @@ Public Class CIdentAndMaintenance
 #Region "Constants"
     Private Const C_StartVersionNum As Integer = 0
 
-    Private Const C_0x08000000 As Integer = 134217728
+    Private Const C_0x08000000 As Integer = &H8000000
 
     ' Positions of the functional arguments of each I&M block
     ' I&M 0
@@ -422,8 +422,6 @@ Public Class CIdentAndMaintenance
                 prm_IM1_TagLocation.DataState = m_ActualIcon
 
             Case e_IM_BlockType.IM2
-                prm_IM2_Header.Value = "0x" & FunctionArguments(C_PHYS_BLK_IM2_Header).Value
-                prm_IM2_InstallationDate.Value = FunctionArguments(C_PHYS_BLK_IM2_InstallationDate).Value
                 prm_IM2_Header.Value = "0x" & FunctionArguments(C_PHYS_BLK_IM2_Header).Value
                 prm_IM2_InstallationDate.Value = FunctionArguments(C_PHYS_BLK_IM2_InstallationDate).Value
                 prm_IM2_Header.DataState = m_ActualIcon

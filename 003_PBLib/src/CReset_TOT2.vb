@@ -7,8 +7,6 @@ Imports MIDETRA.DTM.PrivateFunctions
 Imports JALDETO.GUI
 Imports MIDETRA.DTM.GUI.ParameterControl
 
-Imports NSPBBMCP
-
 Public Class CReset_TOT2
     Implements IExternGUIControl2
     '------------------------------------------------------------------------------

@@ -1,8 +1,6 @@
 Imports JALDETO.GUI
 
 Imports MIDETRA.DTM.PrivateFunctions
-Imports IcsDtmComm_PBBmcp
-Imports DtmLib
 
 <Global.System.CLSCompliant(False)> Partial Public Class CSimulation_AI
     Inherits JALDETO.GUI.CJaldetoAuxPrivateGUIComm
