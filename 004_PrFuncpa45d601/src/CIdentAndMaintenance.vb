@@ -490,9 +490,6 @@ Public Class CIdentAndMaintenance
                 prm_IM2_Header.Value = "0x" & Me.FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_IM2_Header - 4).Value
                 prm_IM2_InstallationDate.Value = Me.FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_IM2_InstallationDate - 4).Value
 
-                prm_IM2_Header.Value = "0x" & Me.FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_IM2_Header - 4).Value
-                prm_IM2_InstallationDate.Value = Me.FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_IM2_InstallationDate - 4).Value
-
                 prm_IM2_Header.DataState = m_ActualIcon
                 prm_IM2_InstallationDate.DataState = m_ActualIcon
             Case e_IM_BlockType.IM3

@@ -86,24 +86,22 @@ Public Class CInternalDiagnosisHistory
         Try
             MyBase.SetLanguage(a_lng)
 
-            Dim translater As JALDETO.GUI.CJaldetoPrivateGUITranslator = Translator
-            lblHeader.Text = "  " & translater.GetEntry("DiagHistory_Header")
-            btnUpdate.Text = translater.GetEntry("btn_Update")
-            btnResetMarkedFlags.Text = translater.GetEntry("btn_ResetMarkedFlags")
-            btnResetAllFlags.Text = translater.GetEntry("btn_ResetAllFlags")
+            lblHeader.Text = "  " & Translator.GetEntry("DiagHistory_Header")
+            btnUpdate.Text = Translator.GetEntry("btn_Update")
+            btnResetMarkedFlags.Text = Translator.GetEntry("btn_ResetMarkedFlags")
+            btnResetAllFlags.Text = Translator.GetEntry("btn_ResetAllFlags")
 
-            lblStdDiag.Text = translater.GetEntry("Diag_Standard")
+            lblStdDiag.Text = Translator.GetEntry("Diag_Standard")
 
-            FG_Std.Item(0, 0) = translater.GetEntry("Diag_colName")
-            FG_Std.Item(0, 1) = translater.GetEntry("Diag_colValue")
+            FG_Std.Item(0, 0) = Translator.GetEntry("Diag_colName")
+            FG_Std.Item(0, 1) = Translator.GetEntry("Diag_colValue")
 
             ' BitName is cached because the update pass rewrites the name column in its own row
             ' order. Each name goes to its bit's current row.
             For idx As Integer = 0 To m_Diag.Length - 1
-                m_Diag(idx).BitName = translater.GetEntry(m_Diag(idx).DictionaryID)
+                m_Diag(idx).BitName = Translator.GetEntry(m_Diag(idx).DictionaryID)
                 FG_Std.Item(m_Diag(idx).TableRow, 0) = m_Diag(idx).BitName
             Next
-            translater = Nothing
 
         Catch ex As Exception
 

@@ -565,7 +565,7 @@ Public Class CSimulation_TOT
 
         Dim a_tbx As TextBox = CType(sender, TextBox)
 
-        Dim _hexAddrLen, _hexValLen As Integer
+        Dim _hexAddrLen As Integer
         Dim _maxValue As Long
 
         Select Case a_tbx.Name

@@ -44,9 +44,9 @@ Public Class CFunctionCalls
     Public Shared Function PostRead_AccessRight(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, _
                                                      ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment) As Boolean
         'Fall local aktuell DTM oder Device die Protection aktiviert ist, eine Message anzeigen 
-        If a_env.CurrentAction = CType(2, MIDETRA.DTM.PrivateFunctions.TCurrentAction) Then
-            ' The message appears only while CurrentAction is 2 and bit &H80 is set; the result is
-            ' True either way.
+        If a_env.CurrentAction = MIDETRA.DTM.PrivateFunctions.TCurrentAction.DEV_UPLOAD Then
+            ' The message appears only during a device upload and while bit &H80 is set; the
+            ' result is True either way.
             If (a_args(0).IntValue And 128) <> 0 Then
                 CUtils.FrameMessage(a_env, "$msg_WritingIsImpossible", "$cap_ParameterProtection", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -115,9 +115,9 @@ Public Class CFunctionCalls
     End Function
 
     ''' <summary>
-    ''' Depending on whether argument 0 reaches 770, flag bit 1 is set on argument 1 or on arguments
-    ''' 2 and 3, and cleared on the other side. And Not and Or leave all other flag bits as they
-    ''' are.
+    ''' Depending on whether argument 0 reaches 770, the Invisible flag is set on argument 1 or on
+    ''' arguments 2 and 3, and cleared on the other side. And Not and Or leave all other flag bits
+    ''' as they are.
     ''' </summary>
     Public Shared Function SetPresentationForDDReference(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, _
                                                          ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment) As Boolean
@@ -131,17 +131,17 @@ Public Class CFunctionCalls
         If a_args(0).IntValue >= 770 Then
             '3.1 oder heher
             '   Presentation frei geben
-            a_args(1).TreeItemFlags = (a_args(1).TreeItemFlags And Not CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
+            a_args(1).TreeItemFlags = (a_args(1).TreeItemFlags And Not MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
             '   Presentation auf Invisible fassen
-            a_args(2).TreeItemFlags = (a_args(2).TreeItemFlags Or CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
-            a_args(3).TreeItemFlags = (a_args(3).TreeItemFlags Or CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
+            a_args(2).TreeItemFlags = (a_args(2).TreeItemFlags Or MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
+            a_args(3).TreeItemFlags = (a_args(3).TreeItemFlags Or MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
         Else
             '3.0 oder kleiner
             '   Presentation auf Invisible fassen
-            a_args(1).TreeItemFlags = (a_args(1).TreeItemFlags Or CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
+            a_args(1).TreeItemFlags = (a_args(1).TreeItemFlags Or MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
             '   Presentation frei geben
-            a_args(2).TreeItemFlags = (a_args(2).TreeItemFlags And Not CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
-            a_args(3).TreeItemFlags = (a_args(3).TreeItemFlags And Not CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
+            a_args(2).TreeItemFlags = (a_args(2).TreeItemFlags And Not MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
+            a_args(3).TreeItemFlags = (a_args(3).TreeItemFlags And Not MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
 
         End If
 
@@ -493,12 +493,12 @@ Public Class CFunctionCalls
                                                  ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment) As Boolean
         'setzt die Items entweder invisible oder auf visible
         For Li As Integer = 1 To a_args.Length - 1
-            ' A zero in argument 0 sets flag bit 1 on every other argument; any other value clears
-            ' it.
+            ' A zero in argument 0 sets the Invisible flag on every other argument; any other value
+            ' clears it.
             If a_args(0).IntValue = 0 Then
-                a_args(Li).TreeItemFlags = (a_args(Li).TreeItemFlags Or CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
+                a_args(Li).TreeItemFlags = (a_args(Li).TreeItemFlags Or MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
             Else
-                a_args(Li).TreeItemFlags = (a_args(Li).TreeItemFlags And Not CType(1, MIDETRA.DTM.PrivateFunctions.TTreeItemFlags))
+                a_args(Li).TreeItemFlags = (a_args(Li).TreeItemFlags And Not MIDETRA.DTM.PrivateFunctions.TTreeItemFlags.Invisible)
             End If
         Next
         Return True
@@ -700,7 +700,6 @@ Public Class CFunctionCalls
     Public Shared Function GetDefault_Lim_TOT(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, _
                                               ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment) As String
         Dim Ausgabe_Lim As Double
-        Dim Outputridx As Integer
         'local variable
         Dim l_args(3) As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
         Ausgabe_Lim = 43800
@@ -720,7 +719,7 @@ Public Class CFunctionCalls
         CUnitConversion.DoUnitConversion(l_args, a_env)
         ' Scales the converted value by argument 6 times 43800. With a multiplier of 1, a value of
         ' 2 becomes 87600.
-        l_args(3).DoubleValue = l_args(3).DoubleValue * CType(a_args(6).DoubleValue * Ausgabe_Lim, Double)
+        l_args(3).DoubleValue = l_args(3).DoubleValue * (a_args(6).DoubleValue * Ausgabe_Lim)
         'setup for DoUnitConvert
         l_args(1) = a_args(4) 'RateUnit
         l_args(2) = a_args(5) 'NewOutputValue

@@ -51,10 +51,7 @@ Friend Class CUtils
       Return Nothing
     End If
 
-    Dim Result As CTurboDataTable
-
-    Result = DataSet.getTable(a_TableName)
-    Return Result
+    Return DataSet.getTable(a_TableName)
   End Function
 
   Public Shared Function GetItem(ByVal a_Table As CTurboDataTable, ByVal a_ItemCol As String, ByVal a_KeyCol As String, ByVal a_key As String) As String
@@ -158,13 +155,11 @@ Ausgang:
       Result = a_Table(a_Table.Length - 1)
     Else
       For iCnt As Integer = 0 To a_Table.Length - 2
-        Dim DataValueLow As Double = a_Table(iCnt)
-        Dim DataValueHigh As Double = a_Table(iCnt + 1)
         If (a_Val >= a_Table(iCnt)) And (a_Val <= a_Table(iCnt + 1)) Then
-          Dim differenceToLowVaule As Double = Math.Abs(a_Val - a_Table(iCnt))
-          Dim differenceToHighVaule As Double = Math.Abs(a_Table(iCnt + 1) - a_Val)
+          Dim differenceToLowValue As Double = Math.Abs(a_Val - a_Table(iCnt))
+          Dim differenceToHighValue As Double = Math.Abs(a_Table(iCnt + 1) - a_Val)
 
-          If differenceToLowVaule < differenceToHighVaule Then
+          If differenceToLowValue < differenceToHighValue Then
             Result = a_Table(iCnt)
           Else
             Result = a_Table(iCnt + 1)
@@ -220,9 +215,9 @@ Ausgang:
     Return s
   End Function
 
-  Friend Shared Function GetLongFromHex(ByVal a_Hex As String, ByVal a_MSB_Filst As Boolean) As Long
+  Friend Shared Function GetLongFromHex(ByVal a_Hex As String, ByVal a_MSB_First As Boolean) As Long
     ' False means the input is least significant byte first. It is rotated before conversion.
-    If a_MSB_Filst = False Then
+    If a_MSB_First = False Then
       a_Hex = RotateHexString(a_Hex)
     End If
     Dim x As New LANTAVIA.DTM.Comm_PB.BMCP.CHexString(a_Hex)
@@ -231,7 +226,7 @@ Ausgang:
     Return l
   End Function
 
-  Friend Shared Function GetHexFromLong(ByVal a_Long As Long, ByVal a_StrLen As Integer, ByVal a_MSB_Filst As Boolean) As String
+  Friend Shared Function GetHexFromLong(ByVal a_Long As Long, ByVal a_StrLen As Integer, ByVal a_MSB_First As Boolean) As String
     Dim x As New LANTAVIA.DTM.Comm_PB.BMCP.CHexString
     x.ConvertFromNumber(a_Long, 0)
     Dim s As String = x.Value
@@ -243,14 +238,14 @@ Ausgang:
       Dim zeros As String = "00000000000000000000000000000000".Substring(0, a_StrLen - s.Length)
       s = zeros & s
     End If
-    If a_MSB_Filst = False Then
+    If a_MSB_First = False Then
       s = RotateHexString(s)
     End If
     Return s
   End Function
 
   Private Shared Function DecodeNibble(ByVal a_c As Char) As Byte
-    '  deklバトion
+    '  Deklaration
     Dim l_byte As Byte
     l_byte = 0
     Try
@@ -269,7 +264,7 @@ Ausgang:
   End Function
 
   Friend Shared Function HexToByte(ByVal a_HexStr As String, ByVal a_StartPos As Integer) As Byte
-    '  deklバトion
+    '  Deklaration
     HexToByte = 0
     If (a_StartPos >= 0) And (a_StartPos <= (a_HexStr.Length - 2)) Then
       Try
@@ -283,7 +278,7 @@ Ausgang:
   End Function
 
   Friend Shared Function HexToWord(ByVal a_HexStr As String, ByVal a_StartPos As Integer) As String
-    '  deklバトion
+    '  Deklaration
     Dim lb(1) As System.Byte
 
     If (a_StartPos >= 0) And (a_StartPos <= (a_HexStr.Length - 4)) Then
