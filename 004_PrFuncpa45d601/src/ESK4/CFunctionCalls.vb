@@ -51,7 +51,7 @@ Public Class CFunctionCalls
       Factor = 25
     End If
 
-    If a_args(1).IntValue = 1013 Then
+    If a_args(1).IntValue = UNITS.Length.mm Then
       a_args(0).DoubleValue *= Factor
     Else
       a_args(0).DoubleValue /= Factor

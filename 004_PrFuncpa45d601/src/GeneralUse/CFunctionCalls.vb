@@ -364,13 +364,13 @@ Public Class CFunctionCalls
         ' The codes 12, 14, 15 and 22 are also the special cases in GetDefault_BMCP. Every other
         ' code gives "1".
         Select Case (a_args(0).IntValue)
-            Case 14
+            Case CLibTypes.VER_ID.ESK4_Flow_ESK3_Mode
                 l_Default = "131"
-            Case 15
+            Case CLibTypes.VER_ID.ESK4_Flow_ESK3_Mode_SK
                 l_Default = "131"
-            Case 22
+            Case CLibTypes.VER_ID.ESK4_Level_ProfileSpec
                 l_Default = "0"
-            Case 12
+            Case CLibTypes.VER_ID.ESK4_Flow_ProfileSpec
                 l_Default = "0"
             Case Else
                 l_Default = "1"
@@ -413,7 +413,7 @@ Public Class CFunctionCalls
         If Resp Then  '1 sensoriliche Einheit - Werte bleiben
             l_Unit = a_args(3).IntValue
         Else '2 Norm wählen und Wert anpassen - Werte auf Norm einsetzen
-            l_Unit = 1342
+            l_Unit = UNITS.Percent
             MaxValue = 100
             MinValue = 0
         End If
@@ -528,22 +528,22 @@ Public Class CFunctionCalls
             End If
 
 
-            ' The blocks after the channel arguments have two lengths. A block whose first value
-            ' is 0 spans 17 arguments and is checked against the linked unit; any other block
-            ' spans 14. An index past the end throws, the Catch reports it and no conversion is
-            ' done.
+            ' The blocks after the channel arguments have two lengths. An analog input block (first
+            ' value 0) spans 17 arguments and its channel is checked against argument 0; any other
+            ' block is a totalizer and spans 14. An index past the end throws, the Catch reports it
+            ' and no conversion is done.
             Do While l_FB < a_args.Length
-                If a_args(l_FB).IntValue = 0 Then
-                    If a_args(l_FB + 2).IntValue = a_args(0).IntValue Then
+                If a_args(l_FB).IntValue = CLibTypes.FB_TYPE.AnalogInput Then
+                    If a_args(l_FB + CLibTypes.AI_INFO.Channel).IntValue = a_args(0).IntValue Then
                         ReDim Preserve l_args(l_args.Length + 1)
-                        ' Each matching block adds two slots: its item at offset 6 first, then the
-                        ' one at offset 5.
-                        l_args(l_args.Length - 2) = a_args(l_FB + 6)
-                        l_args(l_args.Length - 1) = a_args(l_FB + 5)
+                        ' Each matching block adds two slots: its lower input scale value first,
+                        ' then the upper one.
+                        l_args(l_args.Length - 2) = a_args(l_FB + CLibTypes.AI_INFO.InputScaleLowerValue)
+                        l_args(l_args.Length - 1) = a_args(l_FB + CLibTypes.AI_INFO.InputScaleUpperValue)
                     End If
-                    l_FB = l_FB + 17
+                    l_FB = l_FB + CLibTypes.AI_INFO_Length
                 Else
-                    l_FB = l_FB + 14
+                    l_FB = l_FB + CLibTypes.TOT_INFO_Length
                 End If
             Loop
             CUnitConversion.DoUnitConversion(l_args, a_env)
@@ -642,7 +642,7 @@ Public Class CFunctionCalls
                                                   ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment) As String
         ' Unit 1342 is the one SetChannel_AI sets on No. A zero in argument 0 selects the lower
         ' value; any other value selects the upper one.
-        If (a_args(4).IntValue = 1342) Then
+        If (a_args(4).IntValue = UNITS.Percent) Then
             If a_args(0).IntValue = 0 Then
                 Return "0.0"
             Else
@@ -780,29 +780,29 @@ Public Class CFunctionCalls
             ' Types 11 and 21 and any unlisted value keep the base settings above. The other cases
             ' replace only the configuration data, the two lengths and the ident number.
             Select Case a_args(0).IntValue
-                Case 11
+                Case CLibTypes.VER_ID.ESK4_Flow_ManuSpec
                     'Do nothing
-                Case 12
+                Case CLibTypes.VER_ID.ESK4_Flow_ProfileSpec
                     .Cfg_Data = "94418485"
                     .Std_Max_Diag_Data_Len = "14"
                     .Std_Max_Channel_Data_Len = "0C"
                     .Prm_Ident_Number = "9740"
-                Case 14
+                Case CLibTypes.VER_ID.ESK4_Flow_ESK3_Mode
                     .Cfg_Data = "94418485418485"
                     .Std_Max_Diag_Data_Len = "14"
                     .Std_Max_Channel_Data_Len = "13"
                     .Prm_Ident_Number = "F401"
-                Case 15
+                Case CLibTypes.VER_ID.ESK4_Flow_ESK3_Mode_SK
                     .Cfg_Data = "94418485418485"
                     .Std_Max_Diag_Data_Len = "14"
                     .Std_Max_Channel_Data_Len = "13"
                     .Prm_Ident_Number = "F201"
-                Case 21
+                Case CLibTypes.VER_ID.ESK4_Level_ManuSpec
                     .Cfg_Data = "944284858142848581"
                     .Std_Max_Diag_Data_Len = "14"
                     .Std_Max_Channel_Data_Len = "13"
                     .Prm_Ident_Number = "4531"
-                Case 22
+                Case CLibTypes.VER_ID.ESK4_Level_ProfileSpec
                     .Cfg_Data = "94"
                     .Std_Max_Diag_Data_Len = "14"
                     .Std_Max_Channel_Data_Len = "05"
