@@ -22,9 +22,9 @@ Public Class CAlarms_2
     ''' </summary>
     Private Const C_FB_Name As Integer = 0
     Private Const C_ConnectedProcessName As Integer = C_FB_Name + 1
-    'â€”	TA_32* - table (32* elements)
+    '—	TA_32* - table (32* elements)
     'o	[0..3] - Current state for different limit supervision (LO - low value,
-    'Â¨LOLO - very low value, HI - high value, HIHI - very high value)
+    'LOLO - very low value, HI - high value, HIHI - very high value)
     'Note: To get a current state the Current State Bit should be used.
     'Bit 0 - Current State for LO limit
     'Bit 1 - Current State for LOLO limit
@@ -180,7 +180,7 @@ Public Class CAlarms_2
 
         'At the beginning of the DTM session the current bit 15 value (bit set/reset makes possible Update Current State from functional device)
         'should be stored to be sure that no unwanted  bit 15 change action will be executed.
-        m_InitialCurrentStateIsOdd = CBool(CBool(FunctionArguments(C_AlarmSum_Current).IntValue And CLng(&H1)))
+        m_InitialCurrentStateIsOdd = CBool(FunctionArguments(C_AlarmSum_Current).IntValue And &H1)
         'first column cleanup (texts)
         InitParameter(prmOutUnit, a_args(C_OutUnit), a_env, CParameterControl.e_ParamType.UNIT_LABEL)
         ' Gives header row 0 centered text across all columns, using a "Gray" style copied from
@@ -314,9 +314,9 @@ Public Class CAlarms_2
                 ' Bit 0 is flipped relative to its value at start-up, not its current value. This
                 ' happens only once per instance, on the first successful upload, and is published
                 ' by RaiseUpdateDataEvent.
-                lStateValue = lStateValue And Not (CLng(&H1))
+                lStateValue = lStateValue And Not &H1
             Else
-                lStateValue = lStateValue Or CLng(&H1)
+                lStateValue = lStateValue Or &H1
             End If
             FunctionArguments(C_AlarmSum_Current).IntValue = lStateValue
 

@@ -126,10 +126,10 @@ Public Class CDetailedDiagnosis
 
     Private Function IsDisabledBit(ByVal aBitInfo As T_BitInfo) As Boolean
 
-        ' A bit counts as disabled when its mask is at or below 1L << 56, except 140737488355328
+        ' A bit counts as disabled when its mask is at or below 1L << 56, except &H800000000000
         ' (1L << 47) and Long.MinValue (1L << 63). So bits 0 to 56 other than bit 47 are disabled,
         ' and bits 47 and 57 to 63 stay editable.
-        If aBitInfo.BitStringPos <= C_BitStringPosDisabled And aBitInfo.BitStringPos <> 140737488355328 And aBitInfo.BitStringPos <> Long.MinValue Then
+        If aBitInfo.BitStringPos <= C_BitStringPosDisabled And aBitInfo.BitStringPos <> &H800000000000L And aBitInfo.BitStringPos <> Long.MinValue Then
             Return True
         End If
 
@@ -462,8 +462,6 @@ Public Class CDetailedDiagnosis
     End Sub
 
     Private Sub FlexGrid_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles FG_Std.ValidateEdit
-        Dim fg As C1.Win.C1FlexGrid.C1FlexGrid = CType(sender, C1.Win.C1FlexGrid.C1FlexGrid)
-
         If e.Col = 2 Then
             Dim index As Integer = Array.FindIndex(m_Diag, Function(bit) bit.TableRow = e.Row)
             If (index >= 0 And index < m_Diag.Length) Then

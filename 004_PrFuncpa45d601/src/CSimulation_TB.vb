@@ -421,7 +421,6 @@ Public Class CSimulation_TB
         m_ReenterState = False
         Dim sSource As TextBox = CType(sender, TextBox)
         Dim strValue As String = sSource.Text
-        Dim l_bChanged As Boolean = False
         Dim lContent As Single
         '************* handle overloading of digit seperator ************
         strValue = strValue.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)

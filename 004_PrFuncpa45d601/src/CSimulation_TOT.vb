@@ -675,7 +675,6 @@ Public Class CSimulation_TOT
         Dim a_tbx As TextBox = CType(sender, TextBox)
         Dim _StartText As String = a_tbx.Text
         Dim f As Single
-        Dim bret As Boolean = False
 
 
         ' Both "." and "," are turned into the current culture's decimal separator, so "1.5" and

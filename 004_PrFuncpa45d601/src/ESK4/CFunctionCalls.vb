@@ -82,7 +82,6 @@ Public Class CFunctionCalls
 
   Public Shared Function PreEdit_CyclicSlot(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, ByVal a_env As IAppEnvironment) As Boolean
     Dim ci As Integer = a_args(1).IntValue
-    Dim j As Integer = 0
 
     ' Only the combination of &H84 with index 3 is refused; every other case allows the edit.
     If a_args(0).IntValue = &H84 Then
@@ -207,7 +206,6 @@ Public Class CFunctionCalls
   ''' unchanged.
   ''' </summary>
   Public Shared Function ConvertByLinearFunction(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, ByVal a_env As IAppEnvironment) As String
-    Dim Result As Double = 0
     If a_args.Length < 5 Then
       Throw New ArgumentNullException
     End If

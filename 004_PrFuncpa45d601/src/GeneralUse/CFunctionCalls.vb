@@ -506,7 +506,6 @@ Public Class CFunctionCalls
 
     Public Shared Function UpdateChannelUnit(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, _
                          ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment) As Boolean
-        Dim l_linkedUnit As Integer = a_args(0).IntValue
         Dim l_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
         Dim i As Integer
         Dim l_channelCounter As Integer = a_args(4).IntValue
