@@ -180,7 +180,7 @@ Partial Public Class CSimulation_TOT
 
         Label2.BackColor = CStyleGuideColors.COLOR_NAVIGATION
 
-        SetButtonState(a_args(0).CommunicationItem <> "")
+        SetButtonState(a_args(C_VersionPrm).CommunicationItem <> "")
         ' This call disables all buttons whatever the first call set. DataToExternalControlUpdated
         ' enables them again.
         SetButtonState(False)
@@ -396,7 +396,7 @@ Partial Public Class CSimulation_TOT
         If a_ena Then
             ' Read needs a communication item. Write and Write-then-Read are also held back until
             ' one read has succeeded and cleared m_InitialState.
-            bR = (Me.FunctionArguments(0).CommunicationItem <> "")
+            bR = (Me.FunctionArguments(C_VersionPrm).CommunicationItem <> "")
             If Not m_InitialState Then bW = bR
         End If
 
@@ -747,8 +747,8 @@ Partial Public Class CSimulation_TOT
             Case eCommTransAction.ReadVersion
 
                 Dim by_major As Byte, by_minor As Byte
-                by_major = CUtils.HexToByte(FunctionArguments(0).Value, 0)
-                by_minor = CUtils.HexToByte(FunctionArguments(0).Value, 2)
+                by_major = CUtils.HexToByte(FunctionArguments(C_VersionPrm).Value, 0)
+                by_minor = CUtils.HexToByte(FunctionArguments(C_VersionPrm).Value, 2)
 
                 Select Case m_State
                     Case eStates.ReadData_InProgress
