@@ -154,10 +154,10 @@ Public Class CDetailedDiagnosis
         btnUpdate.BackColor = CStyleGuideColors.COLOR_NAVIGATION
         btnWriteMasks.BackColor = CStyleGuideColors.COLOR_NAVIGATION
 
-        SetButtonState(a_args(0).CommunicationItem <> "")
+        SetButtonState(a_args(C_VersionPrm).CommunicationItem <> "")
         SetButtonState(a_env.Communication IsNot Nothing)
 
-        InitDiagnosisFlexGrid(FG_Std, a_args(3).Value, m_Diag, a_env)
+        InitDiagnosisFlexGrid(FG_Std, a_args(C_DiagStdTable).Value, m_Diag, a_env)
 
         'change gridcolor
         cellRange = FG_Std.GetCellRange(1, 1, FG_Std.Rows.Count - 1, 1)
@@ -179,7 +179,7 @@ Public Class CDetailedDiagnosis
         ' filled here.
         SetLanguage(a_env.Language)
 
-        If a_args(0).CommunicationItem <> "" Then
+        If a_args(C_VersionPrm).CommunicationItem <> "" Then
             ' The current device values are read on open, but only when a communication item is
             ' configured.
             btnUpdate_Click(btnUpdate, EventArgs.Empty)    'init dialog
@@ -351,7 +351,7 @@ Public Class CDetailedDiagnosis
         Dim btnWriteMasks_OK As Boolean = False
 
         If a_ena Then
-            btnUpdate_OK = FunctionArguments(0).CommunicationItem <> ""
+            btnUpdate_OK = FunctionArguments(C_VersionPrm).CommunicationItem <> ""
             btnWriteMasks_OK = btnUpdate_OK      'the two enable conditions coincides
         End If
 

@@ -117,7 +117,7 @@ Public Class CDiagLongStatusGDC
         Label2.BackColor = JALDETO.GUI.CStyleGuideColors.COLOR_NAVIGATION
 
 
-        cbxCyclicUpdate.Enabled = (Not Me.FunctionArguments(0).CommunicationItem = "")
+        cbxCyclicUpdate.Enabled = (Not Me.FunctionArguments(C_VersionPrm).CommunicationItem = "")
 
         Me.Translator.AddDictionaryFile("PrFunc_pa45d601")
         Me.Translator.AddDictionaryFile("DTMDataModel")
@@ -271,7 +271,7 @@ Public Class CDiagLongStatusGDC
     Private Sub DataToExternalControlUpdated() Handles MyBase.UpdateDataToExternalControlFinished
         ' Cyclic update needs a communication item on argument 0; losing it also unchecks the box,
         ' which ends the read chain.
-        cbxCyclicUpdate.Enabled = (Not Me.FunctionArguments(0).CommunicationItem = "")
+        cbxCyclicUpdate.Enabled = (Not Me.FunctionArguments(C_VersionPrm).CommunicationItem = "")
         If Not cbxCyclicUpdate.Enabled Then
             cbxCyclicUpdate.Checked = False
         End If

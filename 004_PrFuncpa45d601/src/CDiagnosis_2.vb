@@ -133,7 +133,7 @@ Partial Public Class CDiagnosis_2
 
         ' Index 1 is C_DiagStd. Without a communication item there is nothing to read, so cyclic
         ' update stays disabled.
-        cbxCyclicUpdate.Enabled = Not (FunctionArguments(1).CommunicationItem = "")
+        cbxCyclicUpdate.Enabled = Not (FunctionArguments(C_DiagStd).CommunicationItem = "")
 
         InitDiagnosisFlexGrid(FG_Std, a_args(C_DiagStdTable).Value, m_Diag, a_env)
         InitDiagnosisFlexGrid(FG_Ext, a_args(C_DiagExtTable).Value, m_DiagExt, a_env)

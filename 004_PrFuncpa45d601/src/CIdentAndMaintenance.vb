@@ -282,9 +282,9 @@ Public Class CIdentAndMaintenance
         Me.pnlPA_IM0.Top = Me.pnlIM0.Top
         Me.pnlPA_IM0.Left = Me.pnlIM0.Left
 
-        ' a_args(1) is the C_IM_INDEX argument. Any value not listed here leaves m_BlockNo at IM0,
-        ' its default, and leaves the height at 0.
-        Select Case a_args(1).IntValue
+        ' Any value not listed here leaves m_BlockNo at IM0, its default, and leaves the height
+        ' at 0.
+        Select Case a_args(C_IM_INDEX).IntValue
             Case 65000 '0xFDE8
                 m_BlockNo = e_IM_BlockType.IM0
                 l_panelSize.Height = 696

@@ -118,11 +118,11 @@ Public Class CInternalDiagnosisHistory
         btnResetAllFlags.BackColor = CStyleGuideColors.COLOR_NAVIGATION
         btnResetMarkedFlags.BackColor = CStyleGuideColors.COLOR_NAVIGATION
 
-        SetButtonState(a_args(0).CommunicationItem <> "")
+        SetButtonState(a_args(C_VersionPrm).CommunicationItem <> "")
 
         ' m_Diag is passed ByRef so the ReDim replaces the field. This must run before
         ' SetLanguage, which fills names from m_Diag.
-        InitDiagnosisFlexGrid(FG_Std, a_args(3).Value, m_Diag, a_env)
+        InitDiagnosisFlexGrid(FG_Std, a_args(C_DiagStdTable).Value, m_Diag, a_env)
 
         'alignment per cell
         Dim rg As CellRange = FG_Std.GetCellRange(0, 0, 0, FG_Std.Cols.Count - 1)
@@ -135,7 +135,7 @@ Public Class CInternalDiagnosisHistory
         SetLanguage(a_env.Language)
 
         ' With a communication item, the panel reads the device as soon as it opens.
-        If a_args(0).CommunicationItem <> "" Then
+        If a_args(C_VersionPrm).CommunicationItem <> "" Then
             btnUpdate_Click(btnUpdate, EventArgs.Empty)
         Else
             m_State = eStates.NoAction
@@ -236,7 +236,7 @@ Public Class CInternalDiagnosisHistory
 
     Private Sub UpdateGUI()
 
-        UpdateFlextGrid_1(FG_Std, m_Diag, FunctionArguments(4).Value)
+        UpdateFlextGrid_1(FG_Std, m_Diag, FunctionArguments(C_DiagStdHistory).Value)
 
     End Sub
 

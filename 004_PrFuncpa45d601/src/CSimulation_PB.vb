@@ -10,10 +10,10 @@ Partial Public Class CSimulation_PB
     ''' running.
     ''' </summary>
     Private Enum eStates
-        [NoAction]
-        [ReadData_InProgress]
-        [WriteData_InProgress]
-        [WriteAndReadData_InProgress]
+        NoAction
+        ReadData_InProgress
+        WriteData_InProgress
+        WriteAndReadData_InProgress
     End Enum
 
     ''' <summary>
@@ -21,12 +21,12 @@ Partial Public Class CSimulation_PB
     ''' next.
     ''' </summary>
     Private Enum eCommTransAction
-        [NoAction]
-        [ReadVersion]
-        [ReadData]
-        [WritePassword]
-        [WriteSimulationMode]
-        [WriteData]
+        NoAction
+        ReadVersion
+        ReadData
+        WritePassword
+        WriteSimulationMode
+        WriteData
     End Enum
 
 #End Region
@@ -277,7 +277,7 @@ Partial Public Class CSimulation_PB
         prm_SimulationMode.DataState = JALDETO.GUI.Controls.CParameterControl.e_DataState.ReadOnly
         SetSimulationMode(prm_SimulationMode.IntValue)
 
-        Dim lDiagExt As Long = GeneralUse.CUtils.GetLongFromHex(Me.FunctionArguments(6).Value, False)
+        Dim lDiagExt As Long = GeneralUse.CUtils.GetLongFromHex(Me.FunctionArguments(C_DiagExtSim).Value, False)
         For ValueIdx As Integer = 0 To m_DiagExtSim.Length - 1
             Dim lBitMask As Long = m_DiagExtSim(ValueIdx).BitPos
             ' Each Boolean cell gets the masked value: zero shows the bit as clear, nonzero as
@@ -285,9 +285,9 @@ Partial Public Class CSimulation_PB
             Me.FG_Sim.Item(ValueIdx + 1, 1) = (lDiagExt And lBitMask)
         Next
 
-        LS_ToGUI(Me.tbx_0, 7, Me.tbx_0_1, C_Ls0_NoOfNewValues)
-        LS_ToGUI(Me.tbx_1, 8, Me.tbx_1_1, C_Ls1_NoOfNewValues)
-        LS_ToGUI(Me.tbx_2, 9, Me.tbx_2_1, C_Ls2_NoOfNewValues)
+        LS_ToGUI(Me.tbx_0, C_Ls0_LongStatus, Me.tbx_0_1, C_Ls0_NoOfNewValues)
+        LS_ToGUI(Me.tbx_1, C_Ls1_LongStatus, Me.tbx_1_1, C_Ls1_NoOfNewValues)
+        LS_ToGUI(Me.tbx_2, C_Ls2_LongStatus, Me.tbx_2_1, C_Ls2_NoOfNewValues)
         LS_ToGUI(Me.tbx_3, C_Ls3_LongStatus, Me.tbx_3_1, C_Ls3_NoOfNewValues)
         LS_ToGUI(Me.tbx_4, C_Ls4_LongStatus, Me.tbx_4_1, C_Ls4_NoOfNewValues)
         LS_ToGUI(Me.tbx_5, C_Ls5_LongStatus, Me.tbx_5_1, C_Ls5_NoOfNewValues)
@@ -362,30 +362,29 @@ Partial Public Class CSimulation_PB
             ' counters).
             GetFunctionArguments = New IFunctionArgument(23) {}
             ' First element to read
-            GetFunctionArguments.SetValue(Me.FunctionArguments(4), 0)
+            GetFunctionArguments.SetValue(Me.FunctionArguments(C_SimulationMode), 0)
             GetFunctionArguments.SetValue(Me.FunctionArguments(C_DiagExtSim), 1)
-            ' C_Ls3_NoOfNewValues is 21 here, so Idx runs 0 to 21 and covers the 22 arguments 7 to
-            ' 28.
-            For Idx As Integer = 0 To C_Ls3_NoOfNewValues
-                GetFunctionArguments.SetValue(Me.FunctionArguments(Idx + 7), Idx + 2)
+            ' Idx runs 0 to 21 and covers the 22 arguments 7 to 28.
+            For Idx As Integer = 0 To C_Ls10_NoOfNewValues - C_Ls0_LongStatus
+                GetFunctionArguments.SetValue(Me.FunctionArguments(Idx + C_Ls0_LongStatus), Idx + 2)
             Next
         Else
             If a_SimMode = 1 Then
                 ' Mode 1 writes the 22 long status and counter arguments. Any other mode writes
                 ' only argument 6.
                 GetFunctionArguments = New IFunctionArgument(21) {}
-                For Idx As Integer = 0 To C_Ls3_NoOfNewValues
-                    GetFunctionArguments.SetValue(Me.FunctionArguments(Idx + 7), Idx)
+                For Idx As Integer = 0 To C_Ls10_NoOfNewValues - C_Ls0_LongStatus
+                    GetFunctionArguments.SetValue(Me.FunctionArguments(Idx + C_Ls0_LongStatus), Idx)
                 Next
             Else
                 GetFunctionArguments = New IFunctionArgument(0) {}
-                GetFunctionArguments.SetValue(Me.FunctionArguments(6), 0)
+                GetFunctionArguments.SetValue(Me.FunctionArguments(C_DiagExtSim), 0)
             End If
         End If
     End Function
 
     Private Sub ReadData()
-        Dim FunctionArguments() As IFunctionArgument = GetFunctionArguments(Me.FunctionArguments(4).IntValue, True)
+        Dim FunctionArguments() As IFunctionArgument = GetFunctionArguments(Me.FunctionArguments(C_SimulationMode).IntValue, True)
         m_CommAction = eCommTransAction.ReadData
         ReadFromDevice(FunctionArguments)
     End Sub
@@ -397,7 +396,7 @@ Partial Public Class CSimulation_PB
 
     Private Sub WriteData()
         Dim FunctionArguments() As IFunctionArgument
-        Dim SimMode As Integer = Me.FunctionArguments(4).IntValue
+        Dim SimMode As Integer = Me.FunctionArguments(C_SimulationMode).IntValue
 
         ' This is reached only with a nonzero mode, after the mode itself has been written. GUI
         ' values are copied into the arguments just before they are sent.
@@ -417,7 +416,7 @@ Partial Public Class CSimulation_PB
             Case 2
                 ' The checked grid bits become the hex value of argument 6. It is formatted to a
                 ' length of 12.
-                Me.FunctionArguments(6).Value = ExtractBitsFromFlexGrid(FG_Sim, m_DiagExtSim, 12)
+                Me.FunctionArguments(C_DiagExtSim).Value = ExtractBitsFromFlexGrid(FG_Sim, m_DiagExtSim, 12)
         End Select
 
         FunctionArguments = GetFunctionArguments(SimMode, False)
@@ -432,7 +431,7 @@ Partial Public Class CSimulation_PB
 #Region "Function Buttons"
     Private Sub SimulationMode_Changed(ByVal Sender As JALDETO.GUI.Controls.CParameterControl) Handles prm_SimulationMode.DataChangedByUser
         ' Only the local argument changes here. The device is unaffected until Write.
-        Me.FunctionArguments(4).IntValue = Sender.IntValue
+        Me.FunctionArguments(C_SimulationMode).IntValue = Sender.IntValue
         UpdateGUI()
     End Sub
     Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRead.Click
@@ -514,9 +513,9 @@ Partial Public Class CSimulation_PB
                 End If
                 Exit Sub
             End If
-            ' More than 16 hex digits (C_Ls9_LongStatus is 16) is rejected here, before
-            ' conversion. The range check against MaxNumber follows.
-            If hexString.Length > C_Ls9_LongStatus Then
+            ' More than 16 hex digits is rejected here, before conversion. The range check
+            ' against MaxNumber follows.
+            If hexString.Length > 16 Then
                 If GeneralUse.CUtils.FrameMessage(AppEnvironment, Translator.GetEntry("msg_HexStringTooLong") + vbNewLine + Translator.GetEntry("msg_WouldYouLikeRepeat"), "$cpt_ESK4FlowDTM", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                     m_ReenterState = True
                     e.Cancel = True
@@ -574,7 +573,7 @@ Partial Public Class CSimulation_PB
 
         Select Case m_CommAction
             Case eCommTransAction.ReadVersion
-                Dim VersionNr As Byte = GeneralUse.CUtils.HexToByte(Me.FunctionArguments(0).Value, 0)
+                Dim VersionNr As Byte = GeneralUse.CUtils.HexToByte(Me.FunctionArguments(C_VersionPrm).Value, 0)
                 ' Devices below version 3 get no further transactions. The connection is closed
                 ' and the page goes back to idle before the message is shown.
                 If VersionNr < C_StartVersionNum Then
@@ -600,12 +599,12 @@ Partial Public Class CSimulation_PB
             Case eCommTransAction.WritePassword
                 ' Any nonzero mode goes on to WriteSimulationMode and then WriteData. In mode 0,
                 ' finishing the mode write counts as the data write, so only the mode is sent.
-                If Me.FunctionArguments(4).IntValue Then
+                If Me.FunctionArguments(C_SimulationMode).IntValue Then
                     m_CommAction = eCommTransAction.WriteSimulationMode
                 Else
                     m_CommAction = eCommTransAction.WriteData
                 End If
-                WriteToDevice(Me.FunctionArguments(4))
+                WriteToDevice(Me.FunctionArguments(C_SimulationMode))
             Case eCommTransAction.WriteSimulationMode
                 WriteData()
             Case eCommTransAction.WriteData

@@ -216,11 +216,11 @@ Public Class CSimulation_TB
             ReDim l_FaLocal(7)
         End If
 
-        l_FaLocal(l_index + 0) = FunctionArguments(5) 'SimValue
-        l_FaLocal(l_index + 1) = FunctionArguments(6) 'SimStatus
-        l_FaLocal(l_index + 2) = FunctionArguments(7) 'SimTSSeconds
-        l_FaLocal(l_index + 3) = FunctionArguments(8) 'SimTSFraction
-        l_FaLocal(l_index + 4) = FunctionArguments(9) 'SimTSGDC
+        l_FaLocal(l_index + 0) = FunctionArguments(C_SimValue) 'SimValue
+        l_FaLocal(l_index + 1) = FunctionArguments(C_SimStatus) 'SimStatus
+        l_FaLocal(l_index + 2) = FunctionArguments(C_SimTSSeconds) 'SimTSSeconds
+        l_FaLocal(l_index + 3) = FunctionArguments(C_SimTSFraction) 'SimTSFraction
+        l_FaLocal(l_index + 4) = FunctionArguments(C_SimTSGDC) 'SimTSGDC
         l_FaLocal(l_index + 5) = FunctionArguments(C_SimInputIndex)
         l_FaLocal(l_index + 6) = FunctionArguments(C_SimInputControl)
         l_FaLocal(l_index + 7) = FunctionArguments(C_NoOfViewValues)
@@ -250,14 +250,14 @@ Public Class CSimulation_TB
         Dim l_FAs() As IFunctionArgument
 
         ' SimValue To FA
-        FunctionArguments(5).Value = tbxSimValue.Text
+        FunctionArguments(C_SimValue).Value = tbxSimValue.Text
 
         ' SimStatus To FA
-        FunctionArguments(6).Value = tbxSimStatus.Text.Remove(0, 2)
+        FunctionArguments(C_SimStatus).Value = tbxSimStatus.Text.Remove(0, 2)
 
-        FunctionArguments(7).Value = tbxTS_Seconds.Text
-        FunctionArguments(8).Value = tbxTS_Fraction.Text
-        FunctionArguments(9).Value = tbxTS_GDC.Text
+        FunctionArguments(C_SimTSSeconds).Value = tbxTS_Seconds.Text
+        FunctionArguments(C_SimTSFraction).Value = tbxTS_Fraction.Text
+        FunctionArguments(C_SimTSGDC).Value = tbxTS_GDC.Text
         FunctionArguments(C_SimInputIndex).Value = tbxInputIndex.Text.Remove(0, 2)
         FunctionArguments(C_SimInputControl).Value = tbxInputControl.Text.Remove(0, 2)
         FunctionArguments(C_NoOfViewValues).Value = tbxNoOfNewValues.Text.Remove(0, 2)

@@ -160,7 +160,7 @@ Public Class CSimulation_TOT
 
         pnlSim.Visible = False
 
-        SetButtonState(a_args(0).CommunicationItem <> "")
+        SetButtonState(a_args(C_VersionPrm).CommunicationItem <> "")
 
         SetButtonState(False)
 
@@ -401,7 +401,7 @@ Public Class CSimulation_TOT
         ' Read depends only on a communication item being present. Write also requires a completed
         ' read.
         If a_ena Then
-            b_Read = (FunctionArguments(0).CommunicationItem <> "")
+            b_Read = (FunctionArguments(C_VersionPrm).CommunicationItem <> "")
             If Not m_InitialState Then
                 b_Write = b_Read
             End If
@@ -786,8 +786,8 @@ Public Class CSimulation_TOT
                 Dim p1, p2 As Byte
                 ' The version bytes are taken from offsets 0 and 2 of the version argument's value
                 ' string.
-                p1 = CUtils.HexToByte(FunctionArguments(0).Value, 0)
-                p2 = CUtils.HexToByte(FunctionArguments(0).Value, 2)
+                p1 = CUtils.HexToByte(FunctionArguments(C_VersionPrm).Value, 0)
+                p2 = CUtils.HexToByte(FunctionArguments(C_VersionPrm).Value, 2)
                 ' Each byte is compared on its own against its start constant. If either is lower,
                 ' the button's operation is dropped, the connection is closed, the state is reset
                 ' and only a message is shown.
