@@ -131,8 +131,7 @@ Partial Public Class CDiagnosis_2
         Label2.BackColor = CStyleGuideColors.COLOR_NAVIGATION
         cbxCyclicUpdate.BackColor = CStyleGuideColors.COLOR_NAVIGATION
 
-        ' Index 1 is C_DiagStd. Without a communication item there is nothing to read, so cyclic
-        ' update stays disabled.
+        ' Without a communication item there is nothing to read, so cyclic update stays disabled.
         cbxCyclicUpdate.Enabled = Not (FunctionArguments(C_DiagStd).CommunicationItem = "")
 
         InitDiagnosisFlexGrid(FG_Std, a_args(C_DiagStdTable).Value, m_Diag, a_env)

@@ -554,9 +554,9 @@ Public Class CIdentAndMaintenance
     End Sub
 
     Private Sub Read_IM_Block0()
-        ' Upper bound 15 gives 16 slots, one for each constant from Header (4) to IMSupported
-        ' (19). The slots are filled in argument order.
-        Dim l_Prms(C_PHYS_BLK_IM0_ParentClass - 1) As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
+        ' Upper bound 19 - 4 = 15 gives 16 slots, one for each constant from Header to
+        ' IMSupported. The slots are filled in argument order.
+        Dim l_Prms(C_PHYS_BLK_IM0_IMSupported - C_PHYS_BLK_IM0_Header) As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
 
         l_Prms(0) = FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_IM0_Header - 4)
         l_Prms(1) = FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_IM0_ManufacturerID - 4)
@@ -608,8 +608,8 @@ Public Class CIdentAndMaintenance
         ReadFromDevice(l_Prms)
     End Sub
     Private Sub Read_PA_IM_Block0()
-        ' Upper bound 4 + 5 - 4 = 5 gives six slots, Header (4) to IMSupported (9).
-        Dim l_Prms(C_PHYS_BLK_PA_IM0_Header + 5 - 4) As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
+        ' Upper bound 9 - 4 = 5 gives six slots, Header to IMSupported.
+        Dim l_Prms(C_PHYS_BLK_PA_IM0_IMSupported - C_PHYS_BLK_PA_IM0_Header) As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
 
         l_Prms(0) = FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_PA_IM0_Header - 4)
         l_Prms(1) = FunctionArguments(C_StartIndexBlock + C_PHYS_BLK_PA_IM0_IMVersionMajor - 4)

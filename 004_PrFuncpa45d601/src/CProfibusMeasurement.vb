@@ -85,7 +85,7 @@ Public Class CProfibusMeasurement
         cbxCyclicUpdate.BackColor = JALDETO.GUI.CStyleGuideColors.COLOR_NAVIGATION
 
         ' Cyclic reading is only offered when the value argument has a communication item.
-        cbxCyclicUpdate.Enabled = (FunctionArguments(3).CommunicationItem <> "")
+        cbxCyclicUpdate.Enabled = (FunctionArguments(C_OutValue).CommunicationItem <> "")
 
         ' Range rows and bar graph are shown only when arguments beyond the unit index are passed.
         m_ShowBarGraph = a_args.Length > 7
@@ -97,19 +97,19 @@ Public Class CProfibusMeasurement
         End If
 
         pcOutVal.AppEnv = a_env
-        pcOutVal.FuncArg = a_args(3)
+        pcOutVal.FuncArg = a_args(C_OutValue)
         pcOutVal.Locked = True
 
         cpOutQuality.AppEnv = a_env
-        cpOutQuality.FuncArg = a_args(4)
+        cpOutQuality.FuncArg = a_args(C_OutQuality)
         cpOutQuality.Locked = True
 
         cpOutLimit.AppEnv = a_env
-        cpOutLimit.FuncArg = a_args(5)
+        cpOutLimit.FuncArg = a_args(C_OutLimit)
         cpOutLimit.Locked = True
 
         cpUnit.AppEnv = a_env
-        cpUnit.FuncArg = a_args(6)
+        cpUnit.FuncArg = a_args(C_OutUnit)
         cpUnit.Visible = False
 
         If m_ShowBarGraph Then
@@ -118,11 +118,11 @@ Public Class CProfibusMeasurement
             End If
 
             cpHighRange.AppEnv = a_env
-            cpHighRange.FuncArg = a_args(8)
+            cpHighRange.FuncArg = a_args(C_HighRange)
             cpHighRange.Locked = True
 
             cpLowRange.AppEnv = a_env
-            cpLowRange.FuncArg = a_args(7)
+            cpLowRange.FuncArg = a_args(C_LowRange)
             cpLowRange.Locked = True
 
         Else
@@ -206,10 +206,10 @@ Public Class CProfibusMeasurement
     Private Sub ReadMeasurement()
         ' Upper bound C_OutUnit - C_OutValue = 6 - 3 = 3, so four slots for arguments 3 to 6.
         Dim la_commItems(C_OutUnit - C_OutValue) As IFunctionArgument
-        la_commItems(0) = FunctionArguments(3)
-        la_commItems(1) = FunctionArguments(4)
-        la_commItems(2) = FunctionArguments(5)
-        la_commItems(3) = FunctionArguments(6)
+        la_commItems(0) = FunctionArguments(C_OutValue)
+        la_commItems(1) = FunctionArguments(C_OutQuality)
+        la_commItems(2) = FunctionArguments(C_OutLimit)
+        la_commItems(3) = FunctionArguments(C_OutUnit)
 
         If m_ShowBarGraph Then
             ' Grows to six slots so the lower and upper range are read in the same request.
@@ -263,7 +263,7 @@ Public Class CProfibusMeasurement
     End Sub
 
     Private Sub DataToExternalControlUpdated() Handles MyBase.UpdateDataToExternalControlFinished
-        cbxCyclicUpdate.Enabled = (FunctionArguments(3).CommunicationItem <> "")
+        cbxCyclicUpdate.Enabled = (FunctionArguments(C_OutValue).CommunicationItem <> "")
         ' The communication item can change after an external update, so cyclic reading is stopped
         ' when it disappears.
         If Not cbxCyclicUpdate.Enabled Then
