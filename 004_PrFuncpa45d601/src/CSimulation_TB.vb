@@ -200,8 +200,7 @@ Public Class CSimulation_TB
 
     ''' <summary>
     ''' Read returns 9 entries with SimulationMode at index 0. Write returns 8 entries without the
-    ''' mode, because the mode is written on its own before the data. Indices 5 to 9 are the same
-    ''' slots as C_SimValue to C_SimTSGDC.
+    ''' mode, because the mode is written on its own before the data.
     ''' </summary>
     Private Function GetFunctionArguments(ByVal a_Read As Boolean) As IFunctionArgument()
         Dim l_FaLocal() As IFunctionArgument
@@ -216,11 +215,11 @@ Public Class CSimulation_TB
             ReDim l_FaLocal(7)
         End If
 
-        l_FaLocal(l_index + 0) = FunctionArguments(C_SimValue) 'SimValue
-        l_FaLocal(l_index + 1) = FunctionArguments(C_SimStatus) 'SimStatus
-        l_FaLocal(l_index + 2) = FunctionArguments(C_SimTSSeconds) 'SimTSSeconds
-        l_FaLocal(l_index + 3) = FunctionArguments(C_SimTSFraction) 'SimTSFraction
-        l_FaLocal(l_index + 4) = FunctionArguments(C_SimTSGDC) 'SimTSGDC
+        l_FaLocal(l_index + 0) = FunctionArguments(C_SimValue)
+        l_FaLocal(l_index + 1) = FunctionArguments(C_SimStatus)
+        l_FaLocal(l_index + 2) = FunctionArguments(C_SimTSSeconds)
+        l_FaLocal(l_index + 3) = FunctionArguments(C_SimTSFraction)
+        l_FaLocal(l_index + 4) = FunctionArguments(C_SimTSGDC)
         l_FaLocal(l_index + 5) = FunctionArguments(C_SimInputIndex)
         l_FaLocal(l_index + 6) = FunctionArguments(C_SimInputControl)
         l_FaLocal(l_index + 7) = FunctionArguments(C_NoOfViewValues)
